@@ -1,0 +1,6 @@
+''' <summary>
+''' Controls and docking order are built in the designer partial's InitializeComponent.
+''' </summary>
+Public Class frmMenuBuilder
+
+End Class

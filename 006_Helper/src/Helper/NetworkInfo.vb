@@ -1,0 +1,47 @@
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Diagnostics
+
+Namespace Helper
+''' <summary>
+''' Static helpers for the host's address and the dial-up byte counters of the "RAS Total"
+''' performance category.
+''' </summary>
+Public Class NetworkInfo
+    'Retrieves the local IP Address
+    Public Shared ReadOnly Property LocalIP() As IPAddress
+        Get
+            Dim strHostName As String
+            strHostName = Dns.GetHostName()
+            Dim iphe As IPHostEntry = Dns.GetHostEntry(strHostName)
+            ' Takes the first address the resolver lists for this host name.
+            Return iphe.AddressList(0)
+        End Get
+    End Property
+
+    Public Shared Function GetBytesTransmitted() As Long
+        Try
+            ' The counter is created, read and disposed on every call; nothing is cached between
+            ' calls.
+            Dim p As New PerformanceCounter("RAS Total", "Bytes Transmitted")
+            Dim v As Long = p.RawValue
+            p.Dispose()
+            Return v
+        Catch ex As Exception
+            ' Returns -1 on failure, such as when the counter category is not present.
+            Return -1
+        End Try
+    End Function
+    Public Shared Function GetBytesReceived() As Long
+        Try
+            Dim p As New PerformanceCounter("RAS Total", "Bytes Received")
+            Dim v As Long = p.RawValue
+            p.Dispose()
+            Return v
+        Catch ex As Exception
+            ' Returns 0 on failure.
+            Return 0
+        End Try
+    End Function
+End Class
+End Namespace

@@ -1,0 +1,66 @@
+Imports System.IO
+Imports System.Runtime.InteropServices
+
+Namespace Helper
+''' <summary>
+''' Reports and empties the recycle bin across all drives.
+''' </summary>
+Public Class RecycleBin
+    ''' <summary>
+    ''' Field order and packing have to match what SHQueryRecycleBin writes.
+    ''' </summary>
+    <StructLayout(LayoutKind.Sequential, Pack:=1)> _
+    Private Structure SHQUERYRBINFO
+        Public cbSize As Integer
+        Public i64Size As Long
+        Public i64NumItems As Long
+    End Structure
+    Public Structure RecycleBinInfo
+        Public Items As Long
+        Public Bytes As Long
+        Public Sub New(ByVal Items As Long, ByVal Bytes As Long)
+            Me.Items = Items
+            Me.Bytes = Bytes
+        End Sub
+    End Structure
+
+    Private Declare Auto Function SHQueryRecycleBin Lib "shell32.dll" (ByVal pszRootPath As String, ByRef pSHQueryRBInfo As SHQUERYRBINFO) As Integer
+    Private Declare Auto Function SHEmptyRecycleBin Lib "shell32.dll" Alias "SHEmptyRecycleBinA" (ByVal hWnd As IntPtr, ByVal pszRootPath As String, ByVal dwFlags As Integer) As Integer
+    Private Declare Auto Function SHUpdateRecycleBinIcon Lib "shell32.dll" () As Long
+
+    Public Shared Sub EmptyRecycleBin()
+        ' A null root path empties the bin on every drive; flags of 0 leave the shell's own
+        ' confirmation and progress UI in place.
+        SHEmptyRecycleBin(New IntPtr(), Nothing, 0)
+    End Sub
+    ''' <summary>
+    ''' Sums item count and byte size over every logical drive, for example 3 items on one drive and
+    ''' 2 on another give 5.
+    ''' </summary>
+    Public Shared Function GetRecycleBinInfo() As RecycleBinInfo
+        Dim DriveStrings() As String = Directory.GetLogicalDrives()
+        Dim Drive As String
+        Dim Items As Long
+        Dim Bytes As Long
+        Dim shqrbInfo As New SHQUERYRBINFO
+        For Each Drive In DriveStrings
+            ' cbSize is set before each query because the shell reads it to know the structure
+            ' size.
+            shqrbInfo.cbSize = Marshal.SizeOf(GetType(SHQUERYRBINFO))
+            SHQueryRecycleBin(Drive, shqrbInfo)
+            Items += shqrbInfo.i64NumItems
+            Bytes += shqrbInfo.i64Size
+        Next
+        Dim rbInfo As New RecycleBinInfo(Items, Bytes)
+        Return rbInfo
+    End Function
+    Public Shared Sub OpenRecycleBin()
+        ' Any failure to start Explorer is swallowed, so a failed open does nothing.
+        Try
+            Process.Start("explorer.exe", "::{645FF040-5081-101B-9F08-00AA002F954E}")
+        Catch ex As Exception
+
+        End Try
+    End Sub
+End Class
+End Namespace

@@ -1,0 +1,9 @@
+Namespace smx.MenuSystem
+Partial Friend Class TearOffForm
+
+  Inherits System.Windows.Forms.Form
+
+  Private dd As New ScrollableToolStripDropDownMenu
+
+  End Class
+End Namespace

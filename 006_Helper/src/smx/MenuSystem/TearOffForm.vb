@@ -1,0 +1,52 @@
+Namespace smx.MenuSystem
+Partial Friend Class TearOffForm
+
+  Public Sub New(ByVal dropDown As System.Windows.Forms.ToolStripDropDown, ByVal text As String)
+    MyBase.new()
+
+    Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
+    Me.StartPosition = Windows.Forms.FormStartPosition.Manual
+    ' Opens at the pointer.
+    Me.Location = System.Windows.Forms.Cursor.Position
+    Me.Text = text
+    Me.TopMost = True
+    Me.ShowInTaskbar = False
+    Me.MaximizeBox = False
+    Me.MinimizeBox = False
+
+    Me.dd = New ScrollableToolStripDropDownMenu
+    ' Without this the menu would close as soon as it loses focus.
+    dd.AutoClose = False
+    dd.Renderer = dropDown.Renderer
+
+    dropDown.SuspendLayout()
+
+    ' move to the new control
+    While dropDown.Items.Count <> 1
+      ' Adding an item to dd takes it out of dropDown, so the count drops each pass; the first
+      ' item stays behind.
+      dd.Items.Add(dropDown.Items(1))
+    End While
+
+    ' resume layout
+    dropDown.ResumeLayout(True)
+
+    ' update the size of the form
+    Me.ClientSize = dd.GetPreferredSize(Me.Size)
+
+    ' make the form match
+    dd.Top = 0
+    dd.Left = 0
+    ' A top-level control cannot be added to Controls.
+    dd.TopLevel = False
+    dd.Visible = True
+    Me.Controls.Add(dd)
+
+    Me.Show()
+    Me.Focus()
+    dd.Focus()
+
+  End Sub
+
+  End Class
+End Namespace
