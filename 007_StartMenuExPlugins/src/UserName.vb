@@ -21,7 +21,7 @@ Public Class UserName
                 Case smx.Shell.Icons.IconSizes.Large
                     Size = New Size(48, 48)
 
-                Case smx.Shell.Icons.IconSizes.Normal
+                Case smx.Shell.Icons.IconSizes.Medium
                     Size = New Size(32, 32)
 
                 Case smx.Shell.Icons.IconSizes.Small

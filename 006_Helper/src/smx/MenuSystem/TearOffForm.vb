@@ -23,9 +23,11 @@ Partial Friend Class TearOffForm
 
     ' move to the new control
     While dropDown.Items.Count <> 1
-      ' Adding an item to dd takes it out of dropDown, so the count drops each pass; the first
-      ' item stays behind.
-      dd.Items.Add(dropDown.Items(1))
+      ' Under .NET adding an item to dd takes it out of dropDown; Mono leaves it there, so it is
+      ' removed first. The count drops each pass; the first item stays behind.
+      Dim item As System.Windows.Forms.ToolStripItem = dropDown.Items(1)
+      dropDown.Items.RemoveAt(1)
+      dd.Items.Add(item)
     End While
 
     ' resume layout

@@ -9,6 +9,7 @@ Public Class Icons
         ExtraLarge
         Large
         Small
+        Medium
     End Enum
     Private sysImageList As IconTool
 
@@ -17,11 +18,13 @@ Public Class Icons
 
     Public Sub New(ByVal IconSize As IconSizes)
         m_IconSize = IconSize
-        ' The sizes map one step down: Large uses Medium and ExtraLarge uses Large. Any other
+        ' The sizes map one step down: Large uses Medium and ExtraLarge uses Large; Medium uses Medium. Any other
         ' value leaves sysImageList as Nothing.
         Select Case Me.m_IconSize
             Case IconSizes.Small
                 sysImageList = New IconTool(IconTool.IconSize.Small)
+            Case IconSizes.Medium
+                sysImageList = New IconTool(IconTool.IconSize.Medium)
             Case IconSizes.Large
                 sysImageList = New IconTool(IconTool.IconSize.Medium)
             Case IconSizes.ExtraLarge

@@ -165,7 +165,7 @@ Namespace smx.Toaster
       Animate(speedOfAnimation)
     End Sub
     Private Sub Animate(ByVal speedOfAnimation As TimeSpan)
-      Dim sd As Rectangle = Screen.GetWorkingArea(Control.MousePosition)
+      Dim sd As Rectangle = System.Windows.Forms.Screen.GetWorkingArea(Control.MousePosition)
 
       ' Starts just below the working area, 10 px from its right edge, so the slide begins
       ' off-screen.

@@ -1,4 +1,4 @@
-Namespace Helper
+Namespace smx.Shell
 ''' <summary>
 ''' Shut down, log off and restart, each asking the user to confirm first.
 ''' </summary>
@@ -17,6 +17,7 @@ Public Class Power
     Private Const EWX_FORCE As Integer = &H4
     Private Const EWX_SHUTDOWN As Integer = &H8
     Private Declare Function ExitWindowsEx Lib "user32.dll" (ByVal dwOptions As Integer, ByVal dwReserved As Integer) As Integer
+    Private Declare Function SetSuspendState Lib "powrprof.dll" (ByVal Hibernate As Integer, ByVal ForceCritical As Integer, ByVal DisableWakeEvent As Integer) As Integer
     Private Declare Function GetCurrentProcess Lib "kernel32" () As Integer
     Private Declare Function OpenProcessToken Lib "advapi32" (ByVal ProcessHandle As Integer, ByVal DesiredAccess As Integer, ByRef TokenHandle As Integer) As Integer
     Private Declare Function LookupPrivilegeValue Lib "advapi32" Alias "LookupPrivilegeValueA" (ByVal lpSystemName As String, ByVal lpName As String, ByRef lpLuid As LUID) As Integer
@@ -66,6 +67,18 @@ Public Class Power
         If MessageBox.Show("Are you sure you want to Restart?", "Restart?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
             Call AdjustToken()
             Call ExitWindowsEx(EWX_REBOOT, &HFFFFFFFF)
+        End If
+    End Sub
+    Public Shared Sub Standby()
+        If MessageBox.Show("Are you sure you want to Stand By?", "Stand By?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+            Call AdjustToken()
+            Call SetSuspendState(0, 0, 0)
+        End If
+    End Sub
+    Public Shared Sub Hibernate()
+        If MessageBox.Show("Are you sure you want to Hibernate?", "Hibernate?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+            Call AdjustToken()
+            Call SetSuspendState(1, 0, 0)
         End If
     End Sub
 End Class

@@ -2,7 +2,7 @@ Imports System.Runtime.Remoting.Channels
 Imports System.Runtime.Remoting.Channels.Ipc
 
 
-Namespace Helper.IPC
+Namespace smx.IPC
 Public Class IPCClient
 
     Public Sub New()

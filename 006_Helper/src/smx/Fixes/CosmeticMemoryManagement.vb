@@ -1,11 +1,11 @@
 Imports System.Diagnostics
 
 
-Namespace Helper
+Namespace smx.Fixes
 Public Class CosmeticMemoryManagement
     Private Declare Function SetProcessWorkingSetSize Lib "kernel32.dll" (ByVal process As IntPtr, ByVal minimumWorkingSetSize As Integer, ByVal maximumWorkingSetSize As Integer) As Integer
 
-    Public Shared Sub FlushMemory()
+    Public Shared Sub FlushMemory(ByVal optimize As Boolean)
 
         GC.Collect()
         GC.WaitForPendingFinalizers()

@@ -1,4 +1,4 @@
-Namespace Helper.IPC
+Namespace smx.IPC
 ''' <summary>
 ''' Lets the stateless remote objects reach the IPCServer that created this.
 ''' </summary>

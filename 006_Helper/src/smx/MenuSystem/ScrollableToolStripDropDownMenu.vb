@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports System.ComponentModel
 Imports System.Threading
 
-Namespace Helper
+Namespace smx.MenuSystem
     ''' <summary>
     ''' Drop-down that scrolls by moving every item one item height per wheel step and briefly
     ''' blocks selection after scrolling.
@@ -18,7 +18,7 @@ Namespace Helper
 
         Protected Overrides Sub OnMouseMove(mea As System.Windows.Forms.MouseEventArgs)
             If Not Me.Focused Then
-                SetForegroundWindowEx.SetForeground(Me.Handle)
+                smx.Fixes.SetForegroundWindowEx.Activate(Me.Handle)
             End If
             MyBase.OnMouseMove(mea)
         End Sub
@@ -140,7 +140,7 @@ Namespace Helper
             End If
         End Sub
 
-        Private Sub bwAllowSelection_DoWork(sender As Object, e As ComponentModel.DoWorkEventArgs) Handles bwAllowSelection.DoWork
+        Private Sub bwAllowSelection_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bwAllowSelection.DoWork
             ' Polls in 10 ms steps so a new wheel turn can reset the wait. timeToWait has to stay
             ' a multiple of 10 to reach exactly zero.
             While Not timeToWait = 0
@@ -149,7 +149,7 @@ Namespace Helper
             End While
         End Sub
 
-        Private Sub bwAllowSelection_RunWorkerCompleted(sender As Object, e As ComponentModel.RunWorkerCompletedEventArgs) Handles bwAllowSelection.RunWorkerCompleted
+        Private Sub bwAllowSelection_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwAllowSelection.RunWorkerCompleted
             ' Raised on the thread that started the worker, so the flag is cleared there.
             IsScrolling = False
         End Sub

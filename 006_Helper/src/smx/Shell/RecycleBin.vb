@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Runtime.InteropServices
 
-Namespace Helper
+Namespace smx.Shell
 ''' <summary>
 ''' Reports and empties the recycle bin across all drives.
 ''' </summary>

@@ -3,7 +3,7 @@ Imports System.Runtime.Remoting.Channels
 Imports System.Runtime.Remoting.Channels.Ipc
 
 
-Namespace Helper.IPC
+Namespace smx.IPC
 Public Class IPCServer
 
     Public Event MessageReceived()

@@ -1,4 +1,4 @@
-Namespace Helper.IPC
+Namespace smx.IPC
 Friend Class IPCSharedObject
     Inherits MarshalByRefObject
     Implements IRemoteObject
