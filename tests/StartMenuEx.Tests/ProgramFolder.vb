@@ -20,3 +20,33 @@ Public Module ProgramFolder
     End Sub
 
 End Module
+
+''' <summary>The stand-in desktop the programs run on: the taskbar of stubs/win32, and input.</summary>
+Public Module Desktop
+
+    ''' <summary>Starts the stand-in taskbar of the program folder when it isn't running.</summary>
+    Public Sub EnsureTaskbar()
+        If smx.Shell.TaskBar.StartButtonHandle <> IntPtr.Zero Then Exit Sub
+        Process.Start(ProgramFolder.Folder & "/taskbar")
+        Dim until As Date = Now.AddSeconds(10)
+        While smx.Shell.TaskBar.StartButtonHandle = IntPtr.Zero AndAlso Now < until
+            Threading.Thread.Sleep(50)
+        End While
+    End Sub
+
+    ''' <summary>Runs xdotool with the arguments and waits for it.</summary>
+    Public Sub XDoTool(ByVal arguments As String)
+        Process.Start("xdotool", arguments).WaitForExit()
+    End Sub
+
+    ''' <summary>Pumps the message loop until done gives True or five seconds pass.</summary>
+    Public Function PumpUntil(ByVal done As Func(Of Boolean)) As Boolean
+        Dim until As Date = Now.AddSeconds(5)
+        While Not done() AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+        Return done()
+    End Function
+
+End Module

@@ -105,7 +105,10 @@ Public Class Hotkey
         Public Sub New()
             ' The handle is created here so RegisterHotKey has a window. WM_HOTKEY arrives through
             ' the creating thread's message loop.
-            CreateHandle(New CreateParams())
+            ' Mono's X11 driver wants a Caption, which Windows doesn't.
+            Dim cp As New CreateParams()
+            cp.Caption = ""
+            CreateHandle(cp)
         End Sub
 
         Public Event HotkeyPressed()

@@ -9,8 +9,8 @@ Namespace smx.Shell
                 ByVal hOwner As Integer, _
                 ByVal Unknown1 As Integer, _
                 ByVal Unknown2 As Integer, _
-                <MarshalAs(UnmanagedType.VBByRefStr)> ByRef szTitle As String, _
-                <MarshalAs(UnmanagedType.VBByRefStr)> ByRef szPrompt As String, _
+                <MarshalAs(UnmanagedType.LPTStr)> ByVal szTitle As String, _
+                <MarshalAs(UnmanagedType.LPTStr)> ByVal szPrompt As String, _
                 ByVal uFlags As Integer) As Integer
 
         End Function

@@ -1,15 +1,17 @@
 Namespace smx.Shell
     Public Class TaskBar
 
+        ' The strings are plain in-parameters (LPStr): under Mono, VB's default VBByRefStr
+        ' marshalling of a Declare string throws for Nothing.
         Private Declare Function FindWindow Lib "user32.dll" Alias "FindWindowA" ( _
-        ByVal lpClassName As String, _
-        ByVal lpWindowName As String) As IntPtr
+        <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpClassName As String, _
+        <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpWindowName As String) As IntPtr
 
         Private Declare Function FindWindowEx Lib "user32.dll" Alias "FindWindowExA" ( _
         ByVal hWnd1 As IntPtr, _
         ByVal hWnd2 As IntPtr, _
-        ByVal lpsz1 As String, _
-        ByVal lpsz2 As String _
+        <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpsz1 As String, _
+        <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpsz2 As String _
         ) As IntPtr
 
         'button rectangle
