@@ -50,3 +50,27 @@ Public Module Desktop
     End Function
 
 End Module
+
+''' <summary>The stand-ins' data (stubs/data), copied to a fresh folder once per test run.</summary>
+Public Module StandInData
+
+    Public ReadOnly Root As String = MakeRoot()
+
+    Public ReadOnly Property Shell As String
+        Get
+            Return Root & "/shell"
+        End Get
+    End Property
+
+    Private Function MakeRoot() As String
+        Dim stubs As String = IO.Path.GetFullPath(ProgramFolder.Folder & "/../../../stubs")
+        Dim target As String = IO.Path.Combine(IO.Path.GetTempPath, "smx-tests-" & Process.GetCurrentProcess.Id)
+        Process.Start("cp", "-r """ & stubs & "/data"" """ & target & """").WaitForExit()
+        Environment.SetEnvironmentVariable("SMX_SHELL", target & "/shell")
+        Environment.SetEnvironmentVariable("SMX_MESSENGER", target & "/messenger/contacts.txt")
+        Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", target & "/registry")
+        Environment.SetEnvironmentVariable("PATH", stubs & "/bin:" & Environment.GetEnvironmentVariable("PATH"))
+        Return target
+    End Function
+
+End Module
