@@ -40,7 +40,7 @@ Public Class Main
 
         ' Ctrl+Shift+D opens the debug window. The field is WithEvents so that HotkeyPressed
         ' reaches its handler.
-        hotKey = New smx.Shell.Hotkey(smx.Shell.Hotkey.Modifier.MOD_CONTROL Or smx.Shell.Hotkey.Modifier.MOD_SHIFT, Keys.D)
+        hotKey = New smx.Shell.Hotkey(smx.Shell.Hotkey.Modifier.Control Or smx.Shell.Hotkey.Modifier.Shift, Keys.D)
         InitControls()
         ' This message loop has no main form, so closing dialogs never ends the process. It keeps
         ' running until Application.Exit in Close, and the tray icon and hotkey depend on it.

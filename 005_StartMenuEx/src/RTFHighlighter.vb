@@ -1,6 +1,6 @@
 Imports System.IO
 Imports System.Reflection
-Imports StartMenuEx.Helper
+Imports smx.MenuSystem
 
 Friend Class RTFHighlighter
     Public Highlights As List(Of HighlightInfo)

@@ -50,7 +50,7 @@ Public Class StartMenu
             Me.Close()
         Else
             ' The container is made the foreground window before the menu is shown from it.
-            If Not containerForm.Focused Then smx.Fixes.SetForegroundWindowEx.SetForegroundWindowEx(containerForm.Handle)
+            If Not containerForm.Focused Then smx.Fixes.SetForegroundWindowEx.Activate(containerForm.Handle)
             containerForm.Activate()
 
             Me.Show(containerForm, New Point(0, 0))

@@ -121,11 +121,11 @@ Public Class AllPrograms
     Private Function GetAllProgramsItems() As List(Of ToolStripItem)
         Dim items As New List(Of ToolStripItem)
 
-        Dim programsPath As String = SpecialFolders.GetFolderPath(SpecialFolders.SpecialFolders.CommonStartMenuPrograms)
-        Dim userProgramsPath As String = SpecialFolders.GetFolderPath(SpecialFolders.SpecialFolders.UserStartMenuPrograms)
+        Dim programsPath As String = SpecialFolders.GetFolderPath(SpecialFolders.SpecialFolder.AllUsers_Programs)
+        Dim userProgramsPath As String = SpecialFolders.GetFolderPath(SpecialFolders.SpecialFolder.User_Programs)
 
-        Dim startMenuDirectoryPath As String = SpecialFolders.GetFolderPath(SpecialFolders.SpecialFolders.StartMenu)
-        Dim programsDirectoryPath As String = SpecialFolders.GetFolderPath(SpecialFolders.SpecialFolders.Programs)
+        Dim startMenuDirectoryPath As String = SpecialFolders.GetFolderPath(SpecialFolders.SpecialFolder.User_StartMenu)
+        Dim programsDirectoryPath As String = SpecialFolders.GetFolderPath(SpecialFolders.SpecialFolder.User_Programs)
 
         Dim directories As New List(Of DirectoryInfo)
         directories.AddRange(PathEnumerator.GetDirectories(programsPath))
@@ -292,11 +292,11 @@ Public Class AllPrograms
         End Sub
 
         Private Function GetFolderItems() As List(Of ToolStripItem)
-            Dim allProgramsPath As String = smx.FileSystem.SpecialFolders.GetFolderPath(smx.FileSystem.SpecialFolders.SpecialFolders.CommonStartMenuPrograms)
-            Dim userProgramsPath As String = smx.FileSystem.SpecialFolders.GetFolderPath(smx.FileSystem.SpecialFolders.SpecialFolders.UserStartMenuPrograms)
+            Dim allProgramsPath As String = smx.FileSystem.SpecialFolders.GetFolderPath(smx.FileSystem.SpecialFolders.SpecialFolder.AllUsers_Programs)
+            Dim userProgramsPath As String = smx.FileSystem.SpecialFolders.GetFolderPath(smx.FileSystem.SpecialFolders.SpecialFolder.User_Programs)
 
-            Dim allProgramsDirectoryPath As String = smx.FileSystem.SpecialFolders.GetFolderPath(smx.FileSystem.SpecialFolders.SpecialFolders.StartMenu)
-            Dim userProgramsDirectoryPath As String = smx.FileSystem.SpecialFolders.GetFolderPath(smx.FileSystem.SpecialFolders.SpecialFolders.Programs)
+            Dim allProgramsDirectoryPath As String = smx.FileSystem.SpecialFolders.GetFolderPath(smx.FileSystem.SpecialFolders.SpecialFolder.User_StartMenu)
+            Dim userProgramsDirectoryPath As String = smx.FileSystem.SpecialFolders.GetFolderPath(smx.FileSystem.SpecialFolders.SpecialFolder.User_Programs)
 
             ' Strips whichever root prefixes this folder's path, leaving its relative part.
             ' That relative part is then looked up under both roots, so a folder present in

@@ -136,7 +136,7 @@ Friend Class NotesItem
     Private Sub NotesItem_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Suppresses the save and toolbar sync that LoadFile would otherwise trigger.
         blnInit = True
-        If File.Exists(notesFile) Then rtbMain.LoadFile(notesFile, RichTextBoxStreamType.RichText)
+        If IO.File.Exists(notesFile) Then rtbMain.LoadFile(notesFile, RichTextBoxStreamType.RichText)
         LoadFonts()
         blnInit = False
     End Sub

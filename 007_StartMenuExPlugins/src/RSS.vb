@@ -3,30 +3,30 @@
 ''' menu opens.
 ''' </summary>
 Public Class RSS
-    Inherits Helper.StartMenuExMenuItem
+    Inherits smx.MenuSystem.StartMenuExMenuItem
 
     Private icon As String
     Private url As String
 
-    Private WithEvents rssReader As Helper.RSS.RSSReader
+    Private WithEvents rssReader As smx.Networking.RSS.RSSReader
     Private rssItemIcon As String
 
     Public Sub New()
 
     End Sub
 
-    Public Sub New(ByVal text As String, ByVal icon As String, ByVal url As String, ByVal iconSize As Helper.Icons.IconSizes, ByVal subMenuIconSize As Helper.Icons.IconSizes)
+    Public Sub New(ByVal text As String, ByVal icon As String, ByVal url As String, ByVal iconSize As smx.Shell.Icons.IconSizes, ByVal subMenuIconSize As smx.Shell.Icons.IconSizes)
         MyBase.New(text, iconSize, subMenuIconSize)
         Me.url = url
         Me.icon = icon
-        Me.rssReader = New Helper.RSS.RSSReader(Me.url)
+        Me.rssReader = New smx.Networking.RSS.RSSReader(Me.url)
     End Sub
 
     Public Overrides Function ContainsSubMenus() As Boolean
         Return True
     End Function
 
-    Public Overrides Function GetIconIndex(ByVal Icons As Helper.Icons) As Integer
+    Public Overrides Function GetIconIndex(ByVal Icons As smx.Shell.Icons) As Integer
         If (icon IsNot Nothing) Then
             Return Icons.ExtractIcon(icon, Me.IconSize)
         End If
@@ -76,13 +76,13 @@ Public Class RSS
         ' Covers the parameterless constructor, where no reader exists until the url property is
         ' applied.
         If (Me.rssReader Is Nothing) Then
-            Me.rssReader = New Helper.RSS.RSSReader(Me.url)
+            Me.rssReader = New smx.Networking.RSS.RSSReader(Me.url)
         End If
 
-        Dim feed As Helper.RSS.RssFeed = Me.rssReader.Feed
+        Dim feed As smx.Networking.RSS.RssFeed = Me.rssReader.Feed
         If (feed IsNot Nothing) Then
-            For Each channel As Helper.RSS.RssChannel In feed.Channels
-                For Each feedItem As Helper.RSS.RssItem In channel.Items
+            For Each channel As smx.Networking.RSS.RssChannel In feed.Channels
+                For Each feedItem As smx.Networking.RSS.RssItem In channel.Items
                     Dim text As String = feedItem.Title
                     Dim menuItem As New Item(text, Me.rssItemIcon, feedItem.Link, Me.SubMenuIconSize)
                     ' Read state is keyed by link, not title, so entries sharing a link are marked
@@ -106,15 +106,15 @@ Public Class RSS
         Me.RePopulateMenu()
     End Sub
 
-    Public Overrides ReadOnly Property Properties() As System.Collections.Generic.List(Of Helper.StartMenuExMenuItem.ItemProperty)
+    Public Overrides ReadOnly Property Properties() As System.Collections.Generic.List(Of smx.MenuSystem.StartMenuExMenuItem.ItemProperty)
         Get
-            Dim propertyList As New Generic.List(Of Helper.StartMenuExMenuItem.ItemProperty)
+            Dim propertyList As New Generic.List(Of smx.MenuSystem.StartMenuExMenuItem.ItemProperty)
             With propertyList
-                .Add(New Helper.StartMenuExMenuItem.ItemProperty("Text", "", "The text which will be used for this menu item."))
-                .Add(New Helper.StartMenuExMenuItem.ItemProperty("Icon", "", "The icon which will be used for this menu item."))
-                .Add(New Helper.StartMenuExMenuItem.ItemProperty("SubMenuSize", "Small", "The icon size for sub menus. Can be either Small, Medium or Large."))
-                .Add(New Helper.StartMenuExMenuItem.ItemProperty("URL", "", "The URL of the RSS Feed."))
-                .Add(New Helper.StartMenuExMenuItem.ItemProperty("ItemIcon", "", "The icon used for RSS items."))
+                .Add(New smx.MenuSystem.StartMenuExMenuItem.ItemProperty("Text", "", "The text which will be used for this menu item."))
+                .Add(New smx.MenuSystem.StartMenuExMenuItem.ItemProperty("Icon", "", "The icon which will be used for this menu item."))
+                .Add(New smx.MenuSystem.StartMenuExMenuItem.ItemProperty("SubMenuSize", "Small", "The icon size for sub menus. Can be either Small, Medium or Large."))
+                .Add(New smx.MenuSystem.StartMenuExMenuItem.ItemProperty("URL", "", "The URL of the RSS Feed."))
+                .Add(New smx.MenuSystem.StartMenuExMenuItem.ItemProperty("ItemIcon", "", "The icon used for RSS items."))
             End With
             Return propertyList
         End Get
@@ -124,8 +124,8 @@ Public Class RSS
 
     End Sub
 
-    Public Overrides Sub SetProperties(ByVal Properties As System.Collections.Generic.List(Of Helper.StartMenuExMenuItem.ItemProperty))
-        For Each prop As Helper.StartMenuExMenuItem.ItemProperty In Properties
+    Public Overrides Sub SetProperties(ByVal Properties As System.Collections.Generic.List(Of smx.MenuSystem.StartMenuExMenuItem.ItemProperty))
+        For Each prop As smx.MenuSystem.StartMenuExMenuItem.ItemProperty In Properties
             ' Property names and submenu sizes are matched case-insensitively. Unknown names are
             ' ignored, and an unrecognised size keeps the current one.
             Select Case prop.Name.ToLower
@@ -136,17 +136,17 @@ Public Class RSS
                 Case "submenusize"
                     Select Case prop.Value.ToLower
                         Case "small"
-                            Me.SubMenuIconSize = Helper.Icons.IconSizes.SmallIcons
+                            Me.SubMenuIconSize = smx.Shell.Icons.IconSizes.Small
                         Case "medium"
-                            Me.SubMenuIconSize = Helper.Icons.IconSizes.MediumIcons
+                            Me.SubMenuIconSize = smx.Shell.Icons.IconSizes.Medium
                         Case "large"
-                            Me.SubMenuIconSize = Helper.Icons.IconSizes.LargeIcons
+                            Me.SubMenuIconSize = smx.Shell.Icons.IconSizes.Large
                     End Select
                 Case "url"
                     Me.url = prop.Value
                     ' Assigning a WithEvents field unhooks FeedRefreshed from the previous reader
                     ' and hooks it to the new one.
-                    Me.rssReader = New Helper.RSS.RSSReader(Me.url)
+                    Me.rssReader = New smx.Networking.RSS.RSSReader(Me.url)
                 Case "itemicon"
                     Me.rssItemIcon = prop.Value
             End Select
@@ -175,12 +175,12 @@ Public Class RSS
     ''' One feed entry. It opens its link on left click and toggles its read state on right click.
     ''' </summary>
     Private Class Item
-        Inherits Helper.StartMenuExMenuItem
+        Inherits smx.MenuSystem.StartMenuExMenuItem
 
         Private icon As String
         Private url As String
 
-        Public Sub New(ByVal text As String, ByVal icon As String, ByVal url As String, ByVal iconSize As Helper.Icons.IconSizes)
+        Public Sub New(ByVal text As String, ByVal icon As String, ByVal url As String, ByVal iconSize As smx.Shell.Icons.IconSizes)
             ' Entries use the same size for their own icon and any submenu.
             MyBase.New(text, iconSize, iconSize)
             Me.icon = icon
@@ -191,7 +191,7 @@ Public Class RSS
             Return False
         End Function
 
-        Public Overrides Function GetIconIndex(ByVal Icons As Helper.Icons) As Integer
+        Public Overrides Function GetIconIndex(ByVal Icons As smx.Shell.Icons) As Integer
             If (icon IsNot Nothing) Then
                 Return Icons.ExtractIcon(icon, Me.IconSize)
             End If
@@ -249,7 +249,7 @@ Public Class RSS
             Me.Checked = Not Me.Checked
         End Sub
 
-        Public Overrides ReadOnly Property Properties() As System.Collections.Generic.List(Of Helper.StartMenuExMenuItem.ItemProperty)
+        Public Overrides ReadOnly Property Properties() As System.Collections.Generic.List(Of smx.MenuSystem.StartMenuExMenuItem.ItemProperty)
             Get
 
             End Get
@@ -259,7 +259,7 @@ Public Class RSS
 
         End Sub
 
-        Public Overrides Sub SetProperties(ByVal Properties As System.Collections.Generic.List(Of Helper.StartMenuExMenuItem.ItemProperty))
+        Public Overrides Sub SetProperties(ByVal Properties As System.Collections.Generic.List(Of smx.MenuSystem.StartMenuExMenuItem.ItemProperty))
 
         End Sub
 
@@ -274,5 +274,21 @@ Public Class RSS
 
             End Get
         End Property
+
+        Public Overrides Sub OnMenuReLoaded()
+
+        End Sub
+
+        Public Overrides Sub OnApplicationExit()
+
+        End Sub
     End Class
+
+    Public Overrides Sub OnMenuReLoaded()
+
+    End Sub
+
+    Public Overrides Sub OnApplicationExit()
+
+    End Sub
 End Class

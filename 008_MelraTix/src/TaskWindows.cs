@@ -4,7 +4,7 @@ using System.Runtime.InteropServices;
 using System.Windows.Forms;
 using Microsoft.VisualBasic.CompilerServices;
 
-namespace MelraTix
+namespace smx.Shell
 {
 	public class TaskWindows
 	{
@@ -612,7 +612,8 @@ namespace MelraTix
 			public WindowActivationWatcherForm()
 			{
 				// The handle must exist before RegisterShellHookWindow, which needs it.
-				CreateHandle(new CreateParams());
+				// Mono's X11 driver wants a Caption, which Windows doesn't.
+				CreateHandle(new CreateParams { Caption = "" });
 				
 				RegisterShellHookWindow(Handle);
 			}

@@ -74,3 +74,32 @@ Public Module StandInData
     End Function
 
 End Module
+
+''' <summary>Answers the modal message boxes a step shows, and keeps their texts.</summary>
+Public Class MessageBoxes
+    Public ReadOnly Texts As New List(Of String)
+    Private WithEvents timer As New Timer With {.Interval = 100}
+
+    ''' <summary>Runs the step; each message box it shows is answered with answer.</summary>
+    Public Sub Run(ByVal stepToRun As Action, Optional ByVal answer As DialogResult = DialogResult.OK)
+        Me.answer = answer
+        timer.Start()
+        Try
+            stepToRun()
+        Finally
+            timer.Stop()
+        End Try
+    End Sub
+
+    Private answer As DialogResult
+
+    Private Sub Answer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles timer.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray
+            If f.GetType.Name = "MessageBoxForm" Then
+                ' Mono's message box draws its text itself, from the field msgbox_text.
+                Texts.Add(f.Text & ": " & CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                f.DialogResult = answer
+            End If
+        Next
+    End Sub
+End Class

@@ -386,7 +386,8 @@ Public MustInherit Class StartMenuExMenuItem
   Public Overrides Property Text() As String
     Get
       'if you use & in the menu it treats it as a menuitem selection, so escape it!
-      Return MyBase.Text.Replace("&", "&&")
+      ' Mono's base Text is Nothing until set (.NET gives ""); & "" reads it as .NET does.
+      Return (MyBase.Text & "").Replace("&", "&&")
     End Get
     Set(ByVal Value As String)
       MyBase.Text = Value

@@ -1,0 +1,50 @@
+''' <summary>The start: the menu file loader of StartMenuEx and the hook program.</summary>
+Public Class StartTests
+
+    Public Sub New()
+        ProgramFolder.Enter()
+        Dim data As String = StandInData.Root
+    End Sub
+
+    ''' <summary>Loads a menu file as StartMenu.LoadMenu does; returns the items and the messages shown.</summary>
+    Private Shared Function LoadMenu(ByVal lines As String, ByRef messages As List(Of String)) As List(Of ToolStripItem)
+        Dim file As String = Path.Combine(Path.GetTempPath, "smx-menu-" & Guid.NewGuid.ToString & ".ini")
+        IO.File.WriteAllText(file, lines)
+        Dim loaderType As Type = GetType(StartMenuEx.StartMenu).GetNestedType("MenuDotINILoader", Reflection.BindingFlags.NonPublic)
+        Dim loader As Object = Nothing
+        Dim boxes As New MessageBoxes
+        boxes.Run(Sub() loader = Activator.CreateInstance(loaderType, file, New smx.SmxEvents.SmxEvents))
+        messages = boxes.Texts
+        Return CType(loaderType.GetField("Items").GetValue(loader), List(Of ToolStripItem))
+    End Function
+
+    <Fact>
+    Public Sub DefaultMenuLoadsEveryItem()
+        Dim messages As List(Of String) = Nothing
+        Dim items = LoadMenu(IO.File.ReadAllText(ProgramFolder.Folder & "/user data/menus/1. Normal.ini"), messages)
+        Assert.Empty(messages)
+        Assert.Equal(17, items.Count)
+        Dim network = CType(items(6), ToolStripMenuItem)
+        Assert.Equal({"Connections", "NetworkComputers", "NetworkInfo", "MSNMessenger", "RSS"}, network.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.GetType.Name))
+    End Sub
+
+    <Fact>
+    Public Sub MenuLinesNestSeparateSizeAndReportErrors()
+        Dim messages As List(Of String) = Nothing
+        Dim items = LoadMenu(String.Join(vbCrLf, {
+            "// a comment", "# another", "",
+            "[popup]Text=Outer", "[IconSize]=Large", "[Exec]Text=Inner,Path=taskmgr.exe", "[sep]", "[end]",
+            "[NoSuchType]Text=Broken",
+            "[Run]Text=Run..."}), messages)
+        Assert.Equal(1, messages.Count)
+        Assert.Contains("line 9", messages(0))
+        Assert.Equal({"Popup", "Run"}, items.Select(Function(i) i.GetType.Name))
+        Dim outer = CType(items(0), smx.MenuSystem.StartMenuExMenuItem)
+        Assert.Equal("Outer", outer.Text)
+        Assert.Equal({"Exec", "ToolStripSeparator"}, outer.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.GetType.Name))
+        ' nested items take the parent's submenu size; [IconSize] sets the size of later top-level items
+        Assert.Equal(outer.SubMenuIconSize, CType(outer.DropDownItems(0), smx.MenuSystem.StartMenuExMenuItem).IconSize)
+        Assert.Equal(smx.Shell.Icons.IconSizes.Large, CType(items(1), smx.MenuSystem.StartMenuExMenuItem).IconSize)
+    End Sub
+
+End Class
