@@ -103,3 +103,8 @@ Public Class MessageBoxes
         Next
     End Sub
 End Class
+
+''' <summary>The one IPC server a process can have, shared by the tests.</summary>
+Public Module SharedIpc
+    Public ReadOnly Server As New smx.IPC.IPCServer
+End Module

@@ -6,12 +6,13 @@ Public Class SmxTests
 
     <Fact>
     Public Sub IpcClientMessageReachesServer()
-        Dim server As New smx.IPC.IPCServer
         Dim received As New Threading.ManualResetEvent(False)
-        AddHandler server.MessageReceived, Sub() received.Set()
+        Dim handler As smx.IPC.IPCServer.MessageReceivedEventHandler = Sub() received.Set()
+        AddHandler SharedIpc.Server.MessageReceived, handler
         Dim client As New smx.IPC.IPCClient
         client.SendMessage()
         Assert.True(received.WaitOne(5000))
+        RemoveHandler SharedIpc.Server.MessageReceived, handler
     End Sub
 
     <Fact>

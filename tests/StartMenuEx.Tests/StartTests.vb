@@ -47,4 +47,27 @@ Public Class StartTests
         Assert.Equal(smx.Shell.Icons.IconSizes.Large, CType(items(1), smx.MenuSystem.StartMenuExMenuItem).IconSize)
     End Sub
 
+    ''' <summary>Starts StartMenuHook.exe from the program folder and presses the left button at a point.</summary>
+    Private Shared Function PressAt(ByVal point As Point) As Process
+        Dim hook As Process = Process.Start("mono", """" & ProgramFolder.Folder & "/StartMenuHook.exe""")
+        Threading.Thread.Sleep(3000)
+        Desktop.XDoTool("mousemove " & point.X & " " & point.Y & " mousedown 1 sleep 0.2 mouseup 1")
+        Return hook
+    End Function
+
+    <Fact>
+    Public Sub HookProgramAsksForTheMenuOnAStartButtonPress()
+        Desktop.EnsureTaskbar()
+        Dim button As Rectangle = smx.Shell.TaskBar.StartButtonRectangle
+        Dim received As New Threading.ManualResetEvent(False)
+        Dim handler As smx.IPC.IPCServer.MessageReceivedEventHandler = Sub() received.Set()
+        AddHandler SharedIpc.Server.MessageReceived, handler
+        Dim hook As Process = PressAt(New Point(button.Right + 40, button.Y + 5))
+        Assert.False(received.WaitOne(2000))
+        Desktop.XDoTool("mousemove " & (button.X + 10) & " " & (button.Y + 5) & " mousedown 1 sleep 0.2 mouseup 1")
+        Assert.True(received.WaitOne(5000))
+        RemoveHandler SharedIpc.Server.MessageReceived, handler
+        hook.Kill()
+    End Sub
+
 End Class
