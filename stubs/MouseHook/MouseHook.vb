@@ -38,13 +38,22 @@ Public Class MouseHook
     Private Const WH_MOUSE_LL As Integer = 14
     Private ReadOnly proc As HookProc
     Private ReadOnly hook As IntPtr
+    ''' <summary>Windows calls a low-level hook on the thread that installed it; this control brings the stand-in's calls there.</summary>
+    Private ReadOnly installingThread As New System.Windows.Forms.Control
 
     Public Sub New()
+        installingThread.CreateControl()
         proc = AddressOf OnMouse
         hook = SetWindowsHookEx(WH_MOUSE_LL, proc, IntPtr.Zero, 0)
     End Sub
 
     Private Function OnMouse(ByVal code As Integer, ByVal wParam As IntPtr, ByRef lParam As MSLLHOOKSTRUCT) As IntPtr
+        If installingThread.InvokeRequired Then
+            ' As on Windows, a thread that no longer answers in time lets the message pass.
+            Dim pending As IAsyncResult = installingThread.BeginInvoke(proc, New Object() {code, wParam, lParam})
+            If Not pending.AsyncWaitHandle.WaitOne(1000) Then Return CallNextHookEx(hook, code, wParam, lParam)
+            Return CType(installingThread.EndInvoke(pending), IntPtr)
+        End If
         Dim message As Integer = wParam.ToInt32
         Dim button As System.Windows.Forms.MouseButtons
         Select Case message

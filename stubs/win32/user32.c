@@ -215,6 +215,10 @@ typedef long (*HOOKPROC)(int code, long wparam, void *lparam);
 typedef struct { POINT pt; int mouseData, flags, time; unsigned long extra; } MSLLHOOKSTRUCT;
 static HOOKPROC mouse_proc;
 static volatile int mouse_running;
+typedef struct { int message; MSLLHOOKSTRUCT s; } MOUSE_EVENT;
+/* Each call runs on a thread of its own that ends with it, so the runtime never waits at exit
+   for the polling thread it would otherwise have adopted. */
+static void *mouse_call(void *arg) { MOUSE_EVENT *e = arg; mouse_proc(0, e->message, &e->s); return NULL; }
 
 static void *mouse_loop(void *arg) {
     static const unsigned int masks[] = { Button1Mask, Button3Mask, Button2Mask };
@@ -227,8 +231,9 @@ static void *mouse_loop(void *arg) {
         if (XQueryPointer(d, DefaultRootWindow(d), &r, &c, &rx, &ry, &wx, &wy, &state)) {
             for (int i = 0; i < 3; i++)
                 if ((state ^ last) & masks[i]) {
-                    MSLLHOOKSTRUCT s = { { rx, ry }, 0, 0, 0, 0 };
-                    if (mouse_proc) mouse_proc(0, (state & masks[i]) ? down[i] : down[i] + 1, &s);
+                    MOUSE_EVENT e = { (state & masks[i]) ? down[i] : down[i] + 1, { { rx, ry }, 0, 0, 0, 0 } };
+                    pthread_t call;
+                    if (mouse_proc && !pthread_create(&call, NULL, mouse_call, &e)) pthread_join(call, NULL);
                 }
             last = state;
         }

@@ -48,8 +48,11 @@ Public Class StartTests
     End Sub
 
     ''' <summary>Starts StartMenuHook.exe from the program folder and presses the left button at a point.</summary>
-    Private Shared Function PressAt(ByVal point As Point) As Process
-        Dim hook As Process = Process.Start("mono", """" & ProgramFolder.Folder & "/StartMenuHook.exe""")
+    Private Shared Function PressAt(ByVal point As Point, Optional ByVal tempFolder As String = Nothing) As Process
+        Dim start As New ProcessStartInfo("mono", """" & ProgramFolder.Folder & "/StartMenuHook.exe""") With {.UseShellExecute = False}
+        ' Mono's IPC channel is a socket in the temp folder: an empty one has no server.
+        If tempFolder IsNot Nothing Then start.EnvironmentVariables("TMPDIR") = tempFolder
+        Dim hook As Process = Process.Start(start)
         Threading.Thread.Sleep(3000)
         Desktop.XDoTool("mousemove " & point.X & " " & point.Y & " mousedown 1 sleep 0.2 mouseup 1")
         Return hook
@@ -68,6 +71,17 @@ Public Class StartTests
         Assert.True(received.WaitOne(5000))
         RemoveHandler SharedIpc.Server.MessageReceived, handler
         hook.Kill()
+    End Sub
+
+    <Fact>
+    Public Sub HookProgramExitsWhenNoServerAnswers()
+        Desktop.EnsureTaskbar()
+        Dim button As Rectangle = smx.Shell.TaskBar.StartButtonRectangle
+        Dim temp As String = IO.Directory.CreateDirectory(Path.Combine(StandInData.Root, "no-server")).FullName
+        Dim hook As Process = PressAt(New Point(button.X + 10, button.Y + 5), temp)
+        Dim exited As Boolean = hook.WaitForExit(10000)
+        If Not exited Then hook.Kill()
+        Assert.True(exited)
     End Sub
 
 End Class
