@@ -4,8 +4,9 @@ Imports System.Threading
 Imports System.IO
 
 Public Class main
+    ' Strings passed as Nothing are plain in-parameters (LPStr): Mono's default VBByRefStr throws for Nothing.
     Public Declare Function RegReplaceKey Lib "advapi32.dll" Alias "RegReplaceKeyA" (ByVal hKey As Integer, _
-                                      ByVal lpSubKey As String, _
+                                      <MarshalAs(UnmanagedType.LPStr)> ByVal lpSubKey As String, _
                                       ByVal lpNewFile As String, _
                                       ByVal lpOldFile As String) _
                                       As Integer
@@ -55,7 +56,7 @@ Public Class main
     Const TOKEN_ADJUST_PRIVILEGES = 32
 
     Public Declare Function AdjustTokenPrivileges Lib "advapi32.dll" (ByVal tokenhandle As Integer, ByVal disableprivs As Integer, ByRef Newstate As TOKEN_PRIVILEGES, ByVal bufferlength As Integer, ByVal PreivousState As Integer, ByVal Returnlength As Integer) As Integer
-    Public Declare Function LookupPrivilegeValue Lib "advapi32.dll" Alias "LookupPrivilegeValueA" (ByVal lpSystemName As String, ByVal lpName As String, ByRef lpLuid As LUID) As Integer
+    Public Declare Function LookupPrivilegeValue Lib "advapi32.dll" Alias "LookupPrivilegeValueA" (<MarshalAs(UnmanagedType.LPStr)> ByVal lpSystemName As String, ByVal lpName As String, ByRef lpLuid As LUID) As Integer
     Public Declare Function OpenProcessToken Lib "advapi32.dll" (ByVal ProcessHandle As Integer, ByVal DesiredAccess As Integer, ByRef TokenHandle As Integer) As Integer
     Public Declare Function GetCurrentProcess Lib "kernel32.dll" () As Integer
 
