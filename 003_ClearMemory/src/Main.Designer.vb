@@ -7,6 +7,8 @@ Partial Class Main
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         If disposing AndAlso components IsNot Nothing Then
             components.Dispose()
+            ' Mono's NotifyIcon doesn't join components; left to its finalizer, it keeps the process from ending.
+            NI.Dispose()
         End If
         MyBase.Dispose(disposing)
     End Sub

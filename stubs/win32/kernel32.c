@@ -120,7 +120,8 @@ void GlobalMemoryStatus(MEMORYSTATUS *m) {
     m->dwLength = sizeof *m;
     m->dwMemoryLoad = total ? (int)(100 - avail * 100 / total) : 0;
     m->dwTotalPhys = clamp(total); m->dwAvailPhys = clamp(avail);
-    m->dwTotalPageFile = clamp(swap); m->dwAvailPageFile = clamp(swapfree);
+    /* Windows reports the commit limit as the page file: physical memory and page file together. */
+    m->dwTotalPageFile = clamp(total + swap); m->dwAvailPageFile = clamp(avail + swapfree);
     m->dwTotalVirtual = clamp(total + swap); m->dwAvailVirtual = clamp(avail + swapfree);
 }
 

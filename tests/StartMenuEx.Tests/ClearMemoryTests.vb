@@ -1,0 +1,68 @@
+''' <summary>ClearMemory (003): its form as the program shows it, on the stand-in's memory and registry.</summary>
+Public Class ClearMemoryTests
+
+    Public Sub New()
+        Dim data As String = StandInData.Root
+    End Sub
+
+    ''' <summary>A control or component of the form, by its name.</summary>
+    Private Shared Function Part(ByVal form As Form, ByVal name As String) As Object
+        Return form.GetType.GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form)
+    End Function
+
+    Private Shared Function Shown() As ClearMemory.Main
+        Dim form As New ClearMemory.Main
+        form.Show()
+        Application.DoEvents()
+        Return form
+    End Function
+
+    Private Shared Function MemInfoKB(ByVal name As String) As Long
+        Dim line As String = IO.File.ReadAllLines("/proc/meminfo").First(Function(l) l.StartsWith(name & ":"))
+        Return CLng(line.Split(" "c).Last(Function(w) w <> "kB"))
+    End Function
+
+    <Fact>
+    Public Sub LabelsShowTheMemoryFigures()
+        Dim form = Shown()
+        ' GlobalMemoryStatus has 32-bit fields: the stand-in clamps each to 2^31-1 bytes.
+        Dim total As Long = Math.Min(MemInfoKB("MemTotal") * 1024, Integer.MaxValue)
+        Dim pageFile As Long = Math.Min((MemInfoKB("MemTotal") + MemInfoKB("SwapTotal")) * 1024, Integer.MaxValue)
+        Assert.Equal(total / 1024 & " KB", Part(form, "Lbram2").Text)
+        Assert.Equal(pageFile / 1024 & " KB", Part(form, "Lbpf2").Text)
+        Assert.EndsWith("%)", Part(form, "Lbram1").Text)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SettingsAreStoredReadBackAndRestoredOnCancel()
+        Dim first = Shown()
+        Part(first, "Butrcm").PerformClick()
+        Part(first, "TBar").Value = 60
+        Part(first, "ButOK").PerformClick()
+        first.Close()
+        Assert.Equal(60, Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\VELDEDEX\RegToy").GetValue("Clear"))
+
+        Dim second = Shown()
+        Assert.Equal(60, Part(second, "TBar").Value)
+        Assert.True(Part(second, "CBcpu").Checked)
+        Assert.Equal(10D, Part(second, "NUDinterval").Value)
+        Part(second, "TBar").Value = 90
+        Part(second, "Butcancel").PerformClick()
+        Assert.Equal(60, Part(second, "TBar").Value)
+        second.Close()
+    End Sub
+
+    <Fact>
+    Public Sub OptimizeAndClearRun()
+        Dim form = Shown()
+        Part(form, "Butopt").PerformClick()
+        ' The thread of Clear now runs clear with the rate of the slider; rate 1 keeps the test's
+        ' allocation to a hundredth of the free memory.
+        form.clear(1)
+        Assert.Equal("Xong rồi", Part(form, "TSlb").Text)
+        Assert.Equal(100, Part(form, "TSpb").Value)
+        form.Close()
+    End Sub
+
+End Class
