@@ -66,11 +66,14 @@ Public Class Main
                 items.Add(item)
                 services.Add(service.ServiceName, service)
             Catch
+                ' A fresh row, so a failure part-way leaves no columns behind and the service name stays column 5.
+                item = New ListViewItem
                 item.Text = service.DisplayName
                 item.SubItems.Add(service.Status.ToString)
                 item.SubItems.Add(startup(5))
                 item.SubItems.Add("")
                 item.SubItems.Add(valid(1))
+                item.SubItems.Add(service.ServiceName)
                 item.ForeColor = Color.Red
                 items.Add(item)
                 services.Add(service.ServiceName, service)
@@ -316,9 +319,12 @@ Public Class Main
 
     Private Sub Butdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Butdel.Click
         If ServiceList.SelectedItems.Count > 0 Then
+            ' Mono's message box calls the form's Refresh, which lists the services anew and clears the
+            ' selection, so the rows are taken first.
+            Dim selected As ListViewItem() = ServiceList.SelectedItems.Cast(Of ListViewItem).ToArray
             ' Button2, Cancel, is the default, so pressing Enter does not delete.
             If MessageBox.Show("!!!", "!!!", MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.OK Then
-                For Each item As ListViewItem In ServiceList.SelectedItems
+                For Each item As ListViewItem In selected
                     delservice(item.SubItems(5).Text)
                 Next
                 Refresh()

@@ -50,11 +50,11 @@ Public Class Optimize
             ' that contains the name wins, and a service in none of the lists keeps its current
             ' value.
             If ServiceHelper.exist(ServiceHelper.auto, servicenames(I)) Then
-                Registry.SetValue(key(I), "start", 2)
+                Registry.SetValue(key(I), "Start", 2)
             ElseIf ServiceHelper.exist(ServiceHelper.manual, servicenames(I)) Then
-                Registry.SetValue(key(I), "start", 3)
+                Registry.SetValue(key(I), "Start", 3)
             ElseIf ServiceHelper.exist(ServiceHelper.disable, servicenames(I)) Then
-                Registry.SetValue(key(I), "start", 4)
+                Registry.SetValue(key(I), "Start", 4)
             End If
         Next
         ' This re-reads the registry so the boxes show the values just written.
@@ -64,11 +64,11 @@ Public Class Optimize
         'set lai tat ca service vua 
         For I = 0 To servicenames.Count - 1
             If ServiceHelper.exist(ServiceHelper.autodf, servicenames(I)) Then
-                Registry.SetValue(key(I), "start", 2)
+                Registry.SetValue(key(I), "Start", 2)
             ElseIf ServiceHelper.exist(ServiceHelper.manualdf, servicenames(I)) Then
-                Registry.SetValue(key(I), "start", 3)
+                Registry.SetValue(key(I), "Start", 3)
             ElseIf ServiceHelper.exist(ServiceHelper.disabledf, servicenames(I)) Then
-                Registry.SetValue(key(I), "start", 4)
+                Registry.SetValue(key(I), "Start", 4)
             End If
         Next
         detectall()

@@ -9,7 +9,8 @@ Public Module ServiceHelper
     Public Declare Function ExtractIconEx Lib "shell32.dll" Alias "ExtractIconEx" (ByVal lpszFile As String, ByVal nIconIndex As Integer, ByRef phiconLarge As Integer, ByRef phiconSmall As Integer, ByVal nicons As Integer) As Integer
     Public Declare Function DeleteService Lib "advapi32.dll" (ByVal hService As Integer) As Integer
     Public Declare Function OpenService Lib "advapi32.dll" Alias "OpenServiceA" (ByVal hSCManager As Integer, ByVal lpServiceName As String, ByVal dwDesiredAccess As Integer) As Integer
-    Public Declare Function OpenSCManager Lib "advapi32.dll" Alias "OpenSCManagerA" (ByVal lpMachineName As String, ByVal lpDatabaseName As String, ByVal dwDesiredAccess As Integer) As Integer
+    ' The names may be Nothing: plain in-parameters (LPStr), as Mono's default VBByRefStr throws for Nothing.
+    Public Declare Function OpenSCManager Lib "advapi32.dll" Alias "OpenSCManagerA" (<MarshalAs(UnmanagedType.LPStr)> ByVal lpMachineName As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpDatabaseName As String, ByVal dwDesiredAccess As Integer) As Integer
 
     Public items As New List(Of ListViewItem)
 #Region "tập tin ngôn ngữ"

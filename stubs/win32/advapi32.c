@@ -12,7 +12,8 @@ int LookupPrivilegeValue(const char *system, const char *name, int *luid) { retu
 int AdjustTokenPrivileges(int token, int disable, void *state, int len, void *prev, int *retlen) { (void)token; (void)disable; (void)state; (void)len; (void)prev; if (retlen) *retlen = 0; return 1; }
 
 /* The services are the keys under HKLM\SYSTEM\CurrentControlSet\Services of the stand-in
- * registry ($MONO_REGISTRY_PATH), as the ServiceController stand-in lists them. */
+ * registry ($MONO_REGISTRY_PATH), as the ServiceController stand-in lists them; Mono keeps the
+ * machine's key names in lower case. */
 static char services[64][256];
 static int service_count;
 
@@ -21,7 +22,7 @@ int OpenServiceA(int scm, const char *name, int access) {
     char dir[4096]; const char *reg = getenv("MONO_REGISTRY_PATH"); struct dirent *e; int found = 0;
     (void)access;
     if (scm != 0x5C || !name || !reg || service_count >= 64) return 0;
-    snprintf(dir, sizeof dir, "%s/LocalMachine/SYSTEM/CurrentControlSet/Services", reg);
+    snprintf(dir, sizeof dir, "%s/LocalMachine/system/currentcontrolset/services", reg);
     DIR *d = opendir(dir);
     while (d && (e = readdir(d)) && !found) found = !strcasecmp(e->d_name, name);
     if (d) closedir(d);

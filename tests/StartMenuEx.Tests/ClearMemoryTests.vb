@@ -5,11 +5,6 @@ Public Class ClearMemoryTests
         Dim data As String = StandInData.Root
     End Sub
 
-    ''' <summary>A control or component of the form, by its name.</summary>
-    Private Shared Function Part(ByVal form As Form, ByVal name As String) As Object
-        Return form.GetType.GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form)
-    End Function
-
     Private Shared Function Shown() As ClearMemory.Main
         Dim form As New ClearMemory.Main
         form.Show()

@@ -66,6 +66,9 @@ Public Module StandInData
         Dim stubs As String = IO.Path.GetFullPath(ProgramFolder.Folder & "/../../../stubs")
         Dim target As String = IO.Path.Combine(IO.Path.GetTempPath, "smx-tests-" & Process.GetCurrentProcess.Id)
         Process.Start("cp", "-r """ & stubs & "/data"" """ & target & """").WaitForExit()
+        For Each file As String In IO.Directory.GetFiles(target & "/registry", "*.xml", IO.SearchOption.AllDirectories)
+            IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("@BIN@", ProgramFolder.Folder))
+        Next
         Environment.SetEnvironmentVariable("SMX_SHELL", target & "/shell")
         Environment.SetEnvironmentVariable("SMX_MESSENGER", target & "/messenger/contacts.txt")
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", target & "/registry")
@@ -107,4 +110,11 @@ End Class
 ''' <summary>The one IPC server a process can have, shared by the tests.</summary>
 Public Module SharedIpc
     Public ReadOnly Server As New smx.IPC.IPCServer
+End Module
+
+''' <summary>The controls and components of a program's form, which are Friend, by name.</summary>
+Public Module FormParts
+    Public Function Part(ByVal form As Form, ByVal name As String) As Object
+        Return form.GetType.GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form)
+    End Function
 End Module

@@ -1,0 +1,99 @@
+''' <summary>ServiceManager (002): its form and Optimize dialog over the stand-in service manager and registry.</summary>
+Public Class ServiceManagerTests
+
+    Private Const ServicesKey As String = "HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Services\"
+
+    Public Sub New()
+        Dim data As String = StandInData.Root
+    End Sub
+
+    Private Shared Function Shown() As ServiceManager.Main
+        Dim form As New ServiceManager.Main
+        form.Show()
+        Application.DoEvents()
+        Return form
+    End Function
+
+    ''' <summary>Selects a group of the tree; returns the names and texts of the rows listed.</summary>
+    Private Shared Function Group(ByVal form As ServiceManager.Main, ByVal name As String) As List(Of ListViewItem)
+        Dim tree As TreeView = Part(form, "GroupTree")
+        tree.SelectedNode = tree.Nodes.Find(name, True)(0)
+        Return CType(Part(form, "ServiceList"), ListView).Items.Cast(Of ListViewItem).ToList
+    End Function
+
+    ''' <summary>Selects the row of a service in the list of all services.</summary>
+    Private Shared Function SelectService(ByVal form As ServiceManager.Main, ByVal display As String) As ListViewItem
+        Dim row As ListViewItem = Group(form, "all").First(Function(i) i.Text = display)
+        row.Selected = True
+        Return row
+    End Function
+
+    Private Shared Function Row(ByVal form As ServiceManager.Main, ByVal display As String) As ListViewItem
+        Return Group(form, "all").First(Function(i) i.Text = display)
+    End Function
+
+    <Fact>
+    Public Sub ListsServicesAndFiltersGroups()
+        Dim form = Shown()
+        Dim all = Group(form, "all")
+        Assert.Equal(System.ServiceProcess.ServiceController.GetServices.Length, all.Count)
+        Dim telnet As ListViewItem = all.First(Function(i) i.Text = "Telnet")
+        Assert.Equal("tlntsvr", telnet.SubItems(5).Text)
+        ' a service whose program file exists takes the row's Catch branch (no icon here) and still ends with its name
+        Assert.Equal("spooler", all.First(Function(i) i.Text = "Print Spooler").SubItems(5).Text)
+        Dim stopped = Group(form, "stop")
+        Assert.All(stopped, Sub(i) Assert.Equal("Stopped", i.SubItems(1).Text))
+        Assert.Equal(all.Where(Function(i) i.SubItems(1).Text = "Stopped").Count, stopped.Count)
+        Assert.DoesNotContain(Group(form, "user"), Function(i) i.Text = "Telnet")
+        Assert.Contains(Group(form, "user"), Function(i) i.Text = "Acronis Scheduler2 Service")
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub StartStopAndStartTypeButtons()
+        Dim form = Shown()
+        SelectService(form, "Acronis Scheduler2 Service")
+        Part(form, "Butstop").PerformClick()
+        Assert.Equal("Stopped", Row(form, "Acronis Scheduler2 Service").SubItems(1).Text)
+        SelectService(form, "Acronis Scheduler2 Service")
+        Part(form, "Butstart").PerformClick()
+        Assert.Equal("Running", Row(form, "Acronis Scheduler2 Service").SubItems(1).Text)
+        SelectService(form, "Alerter")
+        Part(form, "Butdisable").PerformClick()
+        Assert.Equal(4, Microsoft.Win32.Registry.GetValue(ServicesKey & "alerter", "Start", Nothing))
+        Assert.Equal(form.startup(4), Row(form, "Alerter").SubItems(2).Text)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DeleteRemovesTheService()
+        Dim form = Shown()
+        SelectService(form, "Windows Time")
+        Dim boxes As New MessageBoxes
+        boxes.Run(Sub() Part(form, "Butdel").PerformClick())
+        Assert.Equal(2, boxes.Texts.Count)
+        Assert.Null(Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Services\w32time"))
+        Assert.DoesNotContain(Group(form, "all"), Function(i) i.Text = "Windows Time")
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub OptimizeAppliesBoxesAndBestSettings()
+        Dim form = Shown()
+        Dim dialog As New ServiceManager.Optimize
+        dialog.Show()
+        Application.DoEvents()
+        Part(dialog, "CBSpooler").Checked = True
+        Part(dialog, "CBThemes").Checked = False
+        Part(dialog, "Butok").PerformClick()
+        Assert.Equal(4, Microsoft.Win32.Registry.GetValue(ServicesKey & "spooler", "Start", Nothing))
+        Assert.Equal(2, Microsoft.Win32.Registry.GetValue(ServicesKey & "themes", "Start", Nothing))
+        ' Best settings: Messenger is one of the services it disables
+        Part(dialog, "Butgeneral").PerformClick()
+        dialog.Close()
+        form.Refresh()
+        Assert.Equal(form.startup(4), Row(form, "Messenger").SubItems(2).Text)
+        form.Close()
+    End Sub
+
+End Class
