@@ -1,3 +1,5 @@
+<Assembly: Xunit.TestCollectionOrderer("StartMenuEx.Tests.ExitLastOrderer", "StartMenuEx.Tests")>
+
 ''' <summary>
 ''' Under Mono, Application.StartupPath is the folder of the process's first argument, which is
 ''' the test host's. Setting it to a file of the test folder makes the test folder, which holds
@@ -73,6 +75,7 @@ Public Module StandInData
         Environment.SetEnvironmentVariable("SMX_MESSENGER", target & "/messenger/contacts.txt")
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", target & "/registry")
         Environment.SetEnvironmentVariable("PATH", stubs & "/bin:" & Environment.GetEnvironmentVariable("PATH"))
+        Environment.SetEnvironmentVariable("MONO_PATH", ProgramFolder.Folder)
         Return target
     End Function
 
@@ -107,10 +110,79 @@ Public Class MessageBoxes
     End Sub
 End Class
 
-''' <summary>The one IPC server a process can have, shared by the tests.</summary>
+''' <summary>
+''' The program's tray as Main.Main sets it up: the start menu, whose IPC server is the one a
+''' process can have, StartMenuHook beside it, and the tray icon with its menu, on a thread of
+''' their own whose message loop serves the start menu's windows.
+''' </summary>
 Public Module SharedIpc
-    Public ReadOnly Server As New smx.IPC.IPCServer
+    Private ReadOnly mainType As Type = GetType(StartMenuEx.Main)
+    Public ReadOnly Menu As StartMenuEx.StartMenu = StartTray()
+
+    Private Function StartTray() As StartMenuEx.StartMenu
+        ProgramFolder.Enter()
+        Dim data As String = StandInData.Root
+        Dim menu As StartMenuEx.StartMenu = Nothing
+        Dim ready As New Threading.ManualResetEvent(False)
+        ' The thread reads no field of this module, whose initialization waits for it.
+        Dim main As Type = GetType(StartMenuEx.Main)
+        ' The program's settings start from their defaults, whatever an earlier run saved.
+        Dim settings As Configuration.ApplicationSettingsBase = main.Assembly.GetType("StartMenuEx.My.MySettings").GetProperty("Default", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        For Each name As String In {"Menu", "Theme", "IconSet"}
+            settings(name) = settings.Properties(name).DefaultValue
+        Next
+        Dim failure As Exception = Nothing
+        Dim tray As New Threading.Thread(Sub()
+                                             Try
+                                                 menu = New StartMenuEx.StartMenu
+                                                 main.GetField("startMenu", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, menu)
+                                                 menu.EnableStartMenuHookService()
+                                                 main.GetMethod("InitControls", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)
+                                             Catch ex As Exception
+                                                 failure = ex
+                                             End Try
+                                             ready.Set()
+                                             If failure Is Nothing Then Application.Run()
+                                         End Sub) With {.IsBackground = True}
+        tray.SetApartmentState(Threading.ApartmentState.STA)
+        tray.Start()
+        ready.WaitOne()
+        If failure IsNot Nothing Then Throw failure
+        Return menu
+    End Function
+
+    Public ReadOnly Property Server As smx.IPC.IPCServer
+        Get
+            Return GetType(StartMenuEx.StartMenu).GetProperty("ipcServer", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Menu)
+        End Get
+    End Property
+
+    ''' <summary>Runs a step on the tray's thread, where the program runs all of its windows.</summary>
+    Public Sub OnTrayThread(ByVal stepToRun As Action)
+        Dim container As Control = GetType(StartMenuEx.StartMenu).GetField("containerForm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Menu)
+        container.Invoke(stepToRun)
+    End Sub
+
+    ''' <summary>The program's settings (My.Settings of StartMenuEx).</summary>
+    Public ReadOnly Property Settings As Configuration.ApplicationSettingsBase
+        Get
+            Return mainType.Assembly.GetType("StartMenuEx.My.MySettings").GetProperty("Default", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        End Get
+    End Property
+
+    ''' <summary>A member of Main's tray (notifyIcon, mnuExit, ...), by name.</summary>
+    Public Function TrayPart(ByVal name As String) As Object
+        Return mainType.GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+    End Function
 End Module
+
+''' <summary>Runs the test classes in their usual order, but the start's first, on a desktop no other test has used, and the one that ends the program last.</summary>
+Public Class ExitLastOrderer
+    Implements Xunit.ITestCollectionOrderer
+    Public Function OrderTestCollections(ByVal collections As IEnumerable(Of Xunit.Abstractions.ITestCollection)) As IEnumerable(Of Xunit.Abstractions.ITestCollection) Implements Xunit.ITestCollectionOrderer.OrderTestCollections
+        Return collections.OrderBy(Function(c) If(c.DisplayName.EndsWith(".StartTests"), 0, If(c.DisplayName.EndsWith("ExitTests"), 2, 1)))
+    End Function
+End Class
 
 ''' <summary>The controls and components of a program's form, which are Friend, by name.</summary>
 Public Module FormParts

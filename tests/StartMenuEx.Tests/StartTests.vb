@@ -3,7 +3,7 @@ Public Class StartTests
 
     Public Sub New()
         ProgramFolder.Enter()
-        Dim data As String = StandInData.Root
+        Dim menu = SharedIpc.Menu
     End Sub
 
     ''' <summary>Loads a menu file as StartMenu.LoadMenu does; returns the items and the messages shown.</summary>
@@ -13,7 +13,8 @@ Public Class StartTests
         Dim loaderType As Type = GetType(StartMenuEx.StartMenu).GetNestedType("MenuDotINILoader", Reflection.BindingFlags.NonPublic)
         Dim loader As Object = Nothing
         Dim boxes As New MessageBoxes
-        boxes.Run(Sub() loader = Activator.CreateInstance(loaderType, file, New smx.SmxEvents.SmxEvents))
+        ' on the tray's thread, where the program makes its menu items
+        SharedIpc.OnTrayThread(Sub() boxes.Run(Sub() loader = Activator.CreateInstance(loaderType, file, New smx.SmxEvents.SmxEvents)))
         messages = boxes.Texts
         Return CType(loaderType.GetField("Items").GetValue(loader), List(Of ToolStripItem))
     End Function
@@ -47,13 +48,20 @@ Public Class StartTests
         Assert.Equal(smx.Shell.Icons.IconSizes.Large, CType(items(1), smx.MenuSystem.StartMenuExMenuItem).IconSize)
     End Sub
 
+    ''' <summary>Closes the start menu, which opens over the Start button at a press that the tray's own StartMenuHook sees.</summary>
+    Private Shared Sub CloseStartMenu()
+        SharedIpc.OnTrayThread(Sub() SharedIpc.Menu.Close())
+    End Sub
+
     ''' <summary>Starts StartMenuHook.exe from the program folder and presses the left button at a point.</summary>
     Private Shared Function PressAt(ByVal point As Point, Optional ByVal tempFolder As String = Nothing) As Process
         Dim start As New ProcessStartInfo("mono", """" & ProgramFolder.Folder & "/StartMenuHook.exe""") With {.UseShellExecute = False}
         ' Mono's IPC channel is a socket in the temp folder: an empty one has no server.
         If tempFolder IsNot Nothing Then start.EnvironmentVariables("TMPDIR") = tempFolder
         Dim hook As Process = Process.Start(start)
-        Threading.Thread.Sleep(3000)
+        ' time for mono to start it and for its hook to follow the buttons
+        Threading.Thread.Sleep(6000)
+        CloseStartMenu()
         Desktop.XDoTool("mousemove " & point.X & " " & point.Y & " mousedown 1 sleep 0.2 mouseup 1")
         Return hook
     End Function
@@ -67,10 +75,12 @@ Public Class StartTests
         AddHandler SharedIpc.Server.MessageReceived, handler
         Dim hook As Process = PressAt(New Point(button.Right + 40, button.Y + 5))
         Assert.False(received.WaitOne(2000))
+        CloseStartMenu()
         Desktop.XDoTool("mousemove " & (button.X + 10) & " " & (button.Y + 5) & " mousedown 1 sleep 0.2 mouseup 1")
-        Assert.True(received.WaitOne(5000))
+        Assert.True(received.WaitOne(10000))
         RemoveHandler SharedIpc.Server.MessageReceived, handler
         hook.Kill()
+        CloseStartMenu()
     End Sub
 
     <Fact>
@@ -81,6 +91,7 @@ Public Class StartTests
         Dim hook As Process = PressAt(New Point(button.X + 10, button.Y + 5), temp)
         Dim exited As Boolean = hook.WaitForExit(10000)
         If Not exited Then hook.Kill()
+        CloseStartMenu()
         Assert.True(exited)
     End Sub
 

@@ -1,0 +1,81 @@
+''' <summary>StartMenuEx's editors as the tray commands open them: theme editor, menu editor, find and replace, plug-ins.</summary>
+Public Class EditorTests
+
+    Public Sub New()
+        ProgramFolder.Enter()
+        Dim menu = SharedIpc.Menu
+    End Sub
+
+    Private Shared Function Colours(ByVal theme As smx.Themes.Theme) As String()
+        Return theme.GetType.GetProperties.Where(Function(p) p.PropertyType Is GetType(Color)).Select(Function(p) p.Name & "=" & CType(p.GetValue(theme), Color).ToArgb).ToArray
+    End Function
+
+    <Fact>
+    Public Sub ThemeEditorSavesWhatThemeLoadReads()
+        Dim file As String = ProgramFolder.Folder & "/user data/themes/" & SharedIpc.Settings("Theme") & ".smxTheme"
+        Dim original As String = IO.File.ReadAllText(file)
+        Using editor As New StartMenuEx.frmThemeEditor
+            editor.Show()
+            Part(editor, "btnRandom1").PerformClick()
+            Dim edited As smx.Themes.Theme = CType(Part(editor, "themeEditor"), StartMenuEx.ThemeEditor).Theme
+            Dim boxes As New MessageBoxes
+            boxes.Run(Sub() Part(editor, "btnSave").PerformClick(), DialogResult.Yes)
+            Assert.Single(boxes.Texts)
+            Assert.Equal(Colours(edited), Colours(smx.Themes.Theme.Load(file)))
+            Assert.NotEqual(original, IO.File.ReadAllText(file))
+        End Using
+        IO.File.WriteAllText(file, original)
+    End Sub
+
+    <Fact>
+    Public Sub MenuEditorListsPluginTypesAndSaves()
+        SharedIpc.OnTrayThread(Sub()
+            Using editor As New StartMenuEx.frmMenuEditor
+                editor.Show()
+                Dim add As ToolStripDropDownButton = Part(editor, "btnAdd")
+                Dim types = add.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text).ToList
+                Assert.Contains("[Exec]", types)
+                Assert.Contains("[RSS]", types)
+                Assert.Contains("[Tasks]", types)
+                Dim text As RichTextBox = Part(editor, "rtbMain")
+                Assert.StartsWith(IO.File.ReadAllLines(ProgramFolder.Folder & "/user data/menus/1. Normal.ini")(0), text.Text)
+                Part(editor, "txtMenuName").Text = "3. Saved"
+                text.Text = "[Run]Text=Run..."
+                Part(editor, "btnSave").PerformClick()
+                Assert.Equal("[Run]Text=Run...", IO.File.ReadAllText(ProgramFolder.Folder & "/user data/menus/3. Saved.ini").Trim)
+            End Using
+            SharedIpc.Settings("Menu") = "1. Normal"
+            SharedIpc.Menu.LoadMenu()
+                               End Sub)
+        IO.File.Delete(ProgramFolder.Folder & "/user data/menus/3. Saved.ini")
+    End Sub
+
+    <Fact>
+    Public Sub FindNextFindsWrapsAndReplaces()
+        Dim text As New RichTextBox With {.Text = "Run calc; run notepad"}
+        Dim host As New Form
+        host.Controls.Add(text)
+        host.Show()
+        Using find As New StartMenuEx.frmFindandReplace(text)
+            find.Show()
+            Part(find, "txtFind").Text = "run"
+            Part(find, "btnFindNext").PerformClick()
+            Assert.Equal(0, text.SelectionStart)
+            Part(find, "btnFindNext").PerformClick()
+            Assert.Equal(10, text.SelectionStart)
+            Part(find, "btnFindNext").PerformClick()
+            Assert.Equal(0, text.SelectionStart)
+            Part(find, "txtReplace").Text = "Start"
+            Part(find, "btnReplace").PerformClick()
+            Assert.Equal("Start calc; run notepad", text.Text)
+            Assert.Equal(12, text.SelectionStart)
+            Part(find, "txtFind").Text = "missing"
+            Dim boxes As New MessageBoxes
+            boxes.Run(Sub() Part(find, "btnFindNext").PerformClick())
+            Assert.Equal({": Not Found"}, boxes.Texts)
+        End Using
+        host.Close()
+
+    End Sub
+
+End Class
