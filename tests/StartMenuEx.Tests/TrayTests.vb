@@ -87,7 +87,7 @@ Public Class TrayTests
         Net.WebRequest.DefaultWebProxy = Net.WebRequest.GetSystemWebProxy()
         Dim boxes As New MessageBoxes
         boxes.Run(Sub() TrayItem("mnuCheckForUpdates").PerformClick(), DialogResult.No)
-        If server IsNot Nothing Then server.Kill()
+        If server IsNot Nothing AndAlso Not server.HasExited Then server.Kill()
         Return boxes.Texts.Single
     End Function
 
