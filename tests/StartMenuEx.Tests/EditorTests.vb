@@ -51,6 +51,24 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub PluginsTreeDescribesEachItemType()
+        SharedIpc.OnTrayThread(Sub()
+                                   Using plugins As New StartMenuEx.frmPlugins
+                                       plugins.Show()
+                                       Dim tree As TreeView = Part(plugins, "tvPlugins")
+                                       Dim names = tree.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToList
+                                       Assert.Contains("Exec", names)
+                                       Assert.Contains("RSS", names)
+                                       Assert.Equal(names.OrderBy(Function(n) n, StringComparer.CurrentCulture), names)
+                                       tree.SelectedNode = tree.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Exec")
+                                       Dim description As String = CType(Part(plugins, "txtDescription"), RichTextBox).Text
+                                       Assert.StartsWith("Exec" & vbLf, description.Replace(vbCr, ""))
+                                       Assert.Contains("Properties", description)
+                                   End Using
+                               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub FindNextFindsWrapsAndReplaces()
         Dim text As New RichTextBox With {.Text = "Run calc; run notepad"}
         Dim host As New Form
