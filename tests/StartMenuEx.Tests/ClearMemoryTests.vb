@@ -5,13 +5,6 @@ Public Class ClearMemoryTests
         Dim data As String = StandInData.Root
     End Sub
 
-    Private Shared Function Shown() As ClearMemory.Main
-        Dim form As New ClearMemory.Main
-        form.Show()
-        Application.DoEvents()
-        Return form
-    End Function
-
     Private Shared Function MemInfoKB(ByVal name As String) As Long
         Dim line As String = IO.File.ReadAllLines("/proc/meminfo").First(Function(l) l.StartsWith(name & ":"))
         Return CLng(line.Split(" "c).Last(Function(w) w <> "kB"))
@@ -19,7 +12,7 @@ Public Class ClearMemoryTests
 
     <Fact>
     Public Sub LabelsShowTheMemoryFigures()
-        Dim form = Shown()
+        Dim form = Shown(Of ClearMemory.Main)()
         ' GlobalMemoryStatus has 32-bit fields: the stand-in clamps each to 2^31-1 bytes.
         Dim total As Long = Math.Min(MemInfoKB("MemTotal") * 1024, Integer.MaxValue)
         Dim pageFile As Long = Math.Min((MemInfoKB("MemTotal") + MemInfoKB("SwapTotal")) * 1024, Integer.MaxValue)
@@ -31,14 +24,14 @@ Public Class ClearMemoryTests
 
     <Fact>
     Public Sub SettingsAreStoredReadBackAndRestoredOnCancel()
-        Dim first = Shown()
+        Dim first = Shown(Of ClearMemory.Main)()
         Part(first, "Butrcm").PerformClick()
         Part(first, "TBar").Value = 60
         Part(first, "ButOK").PerformClick()
         first.Close()
         Assert.Equal(60, Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\VELDEDEX\RegToy").GetValue("Clear"))
 
-        Dim second = Shown()
+        Dim second = Shown(Of ClearMemory.Main)()
         Assert.Equal(60, Part(second, "TBar").Value)
         Assert.True(Part(second, "CBcpu").Checked)
         Assert.Equal(10D, Part(second, "NUDinterval").Value)
@@ -50,7 +43,7 @@ Public Class ClearMemoryTests
 
     <Fact>
     Public Sub OptimizeAndClearRun()
-        Dim form = Shown()
+        Dim form = Shown(Of ClearMemory.Main)()
         Part(form, "Butopt").PerformClick()
         ' The thread of Clear now runs clear with the rate of the slider; rate 1 keeps the test's
         ' allocation to a hundredth of the free memory.

@@ -127,9 +127,8 @@ Public Module SharedIpc
         ' The thread reads no field of this module, whose initialization waits for it.
         Dim main As Type = GetType(StartMenuEx.Main)
         ' The program's settings start from their defaults, whatever an earlier run saved.
-        Dim settings As Configuration.ApplicationSettingsBase = main.Assembly.GetType("StartMenuEx.My.MySettings").GetProperty("Default", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static).GetValue(Nothing)
         For Each name As String In {"Menu", "Theme", "IconSet"}
-            settings(name) = settings.Properties(name).DefaultValue
+            Settings(name) = Settings.Properties(name).DefaultValue
         Next
         Dim failure As Exception = Nothing
         Dim tray As New Threading.Thread(Sub()
@@ -186,6 +185,14 @@ End Class
 
 ''' <summary>The controls and components of a program's form, which are Friend, by name.</summary>
 Public Module FormParts
+    ''' <summary>A new form of a program, shown as the program shows it.</summary>
+    Public Function Shown(Of T As {Form, New})() As T
+        Dim form As New T
+        form.Show()
+        Application.DoEvents()
+        Return form
+    End Function
+
     Public Function Part(ByVal form As Form, ByVal name As String) As Object
         Return form.GetType.GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form)
     End Function

@@ -7,13 +7,6 @@ Public Class ServiceManagerTests
         Dim data As String = StandInData.Root
     End Sub
 
-    Private Shared Function Shown() As ServiceManager.Main
-        Dim form As New ServiceManager.Main
-        form.Show()
-        Application.DoEvents()
-        Return form
-    End Function
-
     ''' <summary>Selects a group of the tree; returns the names and texts of the rows listed.</summary>
     Private Shared Function Group(ByVal form As ServiceManager.Main, ByVal name As String) As List(Of ListViewItem)
         Dim tree As TreeView = Part(form, "GroupTree")
@@ -23,9 +16,9 @@ Public Class ServiceManagerTests
 
     ''' <summary>Selects the row of a service in the list of all services.</summary>
     Private Shared Function SelectService(ByVal form As ServiceManager.Main, ByVal display As String) As ListViewItem
-        Dim row As ListViewItem = Group(form, "all").First(Function(i) i.Text = display)
-        row.Selected = True
-        Return row
+        Dim found As ListViewItem = Row(form, display)
+        found.Selected = True
+        Return found
     End Function
 
     Private Shared Function Row(ByVal form As ServiceManager.Main, ByVal display As String) As ListViewItem
@@ -34,7 +27,7 @@ Public Class ServiceManagerTests
 
     <Fact>
     Public Sub ListsServicesAndFiltersGroups()
-        Dim form = Shown()
+        Dim form = Shown(Of ServiceManager.Main)()
         Dim all = Group(form, "all")
         Assert.Equal(System.ServiceProcess.ServiceController.GetServices.Length, all.Count)
         Dim telnet As ListViewItem = all.First(Function(i) i.Text = "Telnet")
@@ -51,7 +44,7 @@ Public Class ServiceManagerTests
 
     <Fact>
     Public Sub StartStopAndStartTypeButtons()
-        Dim form = Shown()
+        Dim form = Shown(Of ServiceManager.Main)()
         SelectService(form, "Acronis Scheduler2 Service")
         Part(form, "Butstop").PerformClick()
         Assert.Equal("Stopped", Row(form, "Acronis Scheduler2 Service").SubItems(1).Text)
@@ -67,7 +60,7 @@ Public Class ServiceManagerTests
 
     <Fact>
     Public Sub DeleteRemovesTheService()
-        Dim form = Shown()
+        Dim form = Shown(Of ServiceManager.Main)()
         SelectService(form, "Windows Time")
         Dim boxes As New MessageBoxes
         boxes.Run(Sub() Part(form, "Butdel").PerformClick())
@@ -79,7 +72,7 @@ Public Class ServiceManagerTests
 
     <Fact>
     Public Sub OptimizeAppliesBoxesAndBestSettings()
-        Dim form = Shown()
+        Dim form = Shown(Of ServiceManager.Main)()
         Dim dialog As New ServiceManager.Optimize
         dialog.Show()
         Application.DoEvents()
