@@ -1,10 +1,11 @@
 Imports System.Net
 Imports System.Net.Sockets
 
-' Stand-in for the maker's update server, which can't be had: a small HTTP server on 127.0.0.1
-' that answers every GET with the text of a file, the current version. The program's web
-' requests reach it as their proxy (stubs/run sets http_proxy).
-' UpdateServer.exe <port> <file>
+' Stand-in for the web servers the program asks, which can't be had: the maker's update server
+' and the default menu's news feed. A small HTTP server on 127.0.0.1 that answers a GET with the
+' file of a folder named by the last part of the address (currentVersion, news.rss), or 404.
+' The program's web requests reach it as their proxy (stubs/run sets http_proxy).
+' UpdateServer.exe <port> <folder>
 Module UpdateServer
     Sub Main(ByVal args As String())
         Dim listener As New TcpListener(IPAddress.Loopback, CInt(args(0)))
@@ -17,8 +18,11 @@ Module UpdateServer
                 Do While Not String.IsNullOrEmpty(reader.ReadLine())
                 Loop
                 Console.Error.WriteLine("update server: " & request)
-                Dim body As Byte() = IO.File.ReadAllBytes(args(1))
-                Dim head As Byte() = Text.Encoding.ASCII.GetBytes("HTTP/1.0 200 OK" & vbCrLf & "Content-Type: text/plain" & vbCrLf & "Content-Length: " & body.Length & vbCrLf & vbCrLf)
+                Dim address As String = request.Split(" "c)(1)
+                Dim file As String = IO.Path.Combine(args(1), address.Substring(address.LastIndexOf("/"c) + 1))
+                Dim body As Byte() = If(IO.File.Exists(file), IO.File.ReadAllBytes(file), New Byte() {})
+                Dim status As String = If(IO.File.Exists(file), "200 OK", "404 Not Found")
+                Dim head As Byte() = Text.Encoding.ASCII.GetBytes("HTTP/1.0 " & status & vbCrLf & "Content-Type: text/plain" & vbCrLf & "Content-Length: " & body.Length & vbCrLf & vbCrLf)
                 stream.Write(head, 0, head.Length)
                 stream.Write(body, 0, body.Length)
             End Using

@@ -68,6 +68,8 @@ Public Module StandInData
         Dim stubs As String = IO.Path.GetFullPath(ProgramFolder.Folder & "/../../../stubs")
         Dim target As String = IO.Path.Combine(IO.Path.GetTempPath, "smx-tests-" & Process.GetCurrentProcess.Id)
         Process.Start("cp", "-r """ & stubs & "/data"" """ & target & """").WaitForExit()
+        ' as stubs/run: the phone book to Mono's common application data folder
+        Process.Start("cp", "-rn """ & stubs & "/data/common/."" /usr/share/").WaitForExit()
         For Each file As String In IO.Directory.GetFiles(target & "/registry", "*.xml", IO.SearchOption.AllDirectories)
             IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("@BIN@", ProgramFolder.Folder))
         Next
@@ -195,5 +197,62 @@ Public Module FormParts
 
     Public Function Part(ByVal form As Form, ByVal name As String) As Object
         Return form.GetType.GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form)
+    End Function
+End Module
+
+''' <summary>Menu lines read as StartMenu.LoadMenu reads a menu file, on the tray's thread, where the program makes its menu items.</summary>
+Public Module MenuFile
+    ''' <summary>Loads the lines; returns the items and the messages shown.</summary>
+    Public Function Load(ByVal lines As String, ByRef messages As List(Of String)) As List(Of ToolStripItem)
+        Dim file As String = Path.Combine(Path.GetTempPath, "smx-menu-" & Guid.NewGuid.ToString & ".ini")
+        IO.File.WriteAllText(file, lines)
+        Dim loaderType As Type = GetType(StartMenuEx.StartMenu).GetNestedType("MenuDotINILoader", Reflection.BindingFlags.NonPublic)
+        Dim loader As Object = Nothing
+        Dim boxes As New MessageBoxes
+        SharedIpc.OnTrayThread(Sub() boxes.Run(Sub() loader = Activator.CreateInstance(loaderType, file, New smx.SmxEvents.SmxEvents)))
+        messages = boxes.Texts
+        Return CType(loaderType.GetField("Items").GetValue(loader), List(Of ToolStripItem))
+    End Function
+
+    ''' <summary>The item of one menu line, such as "[Tasks]Text=Tasks".</summary>
+    Public Function Item(ByVal line As String) As smx.MenuSystem.StartMenuExMenuItem
+        Return CType(Load(line, Nothing).Single, smx.MenuSystem.StartMenuExMenuItem)
+    End Function
+End Module
+
+''' <summary>The process's standard error, which the programs it starts inherit: where the Windows stand-ins print the calls they get.</summary>
+Public Module StandardError
+    <Runtime.InteropServices.DllImport("libc")>
+    Private Function open(ByVal path As String, ByVal flags As Integer, ByVal mode As Integer) As Integer
+    End Function
+    <Runtime.InteropServices.DllImport("libc")>
+    Private Function dup(ByVal fd As Integer) As Integer
+    End Function
+    <Runtime.InteropServices.DllImport("libc")>
+    Private Function dup2(ByVal fd As Integer, ByVal fd2 As Integer) As Integer
+    End Function
+    <Runtime.InteropServices.DllImport("libc")>
+    Private Function close(ByVal fd As Integer) As Integer
+    End Function
+
+    ''' <summary>Runs the step with standard error going to a file; returns what was written there once it holds expected, or after five seconds.</summary>
+    Public Function During(ByVal stepToRun As Action, ByVal expected As String) As String
+        Dim file As String = Path.Combine(Path.GetTempPath, "smx-stderr-" & Guid.NewGuid.ToString)
+        Dim saved As Integer = dup(2)
+        ' O_WRONLY Or O_CREAT Or O_APPEND
+        Dim fd As Integer = open(file, &H441, &O644)
+        dup2(fd, 2)
+        close(fd)
+        Try
+            stepToRun()
+            Dim until As Date = Now.AddSeconds(5)
+            While Not IO.File.ReadAllText(file).Contains(expected) AndAlso Now < until
+                Threading.Thread.Sleep(50)
+            End While
+        Finally
+            dup2(saved, 2)
+            close(saved)
+        End Try
+        Return IO.File.ReadAllText(file)
     End Function
 End Module

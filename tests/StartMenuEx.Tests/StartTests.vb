@@ -6,23 +6,10 @@ Public Class StartTests
         Dim menu = SharedIpc.Menu
     End Sub
 
-    ''' <summary>Loads a menu file as StartMenu.LoadMenu does; returns the items and the messages shown.</summary>
-    Private Shared Function LoadMenu(ByVal lines As String, ByRef messages As List(Of String)) As List(Of ToolStripItem)
-        Dim file As String = Path.Combine(Path.GetTempPath, "smx-menu-" & Guid.NewGuid.ToString & ".ini")
-        IO.File.WriteAllText(file, lines)
-        Dim loaderType As Type = GetType(StartMenuEx.StartMenu).GetNestedType("MenuDotINILoader", Reflection.BindingFlags.NonPublic)
-        Dim loader As Object = Nothing
-        Dim boxes As New MessageBoxes
-        ' on the tray's thread, where the program makes its menu items
-        SharedIpc.OnTrayThread(Sub() boxes.Run(Sub() loader = Activator.CreateInstance(loaderType, file, New smx.SmxEvents.SmxEvents)))
-        messages = boxes.Texts
-        Return CType(loaderType.GetField("Items").GetValue(loader), List(Of ToolStripItem))
-    End Function
-
     <Fact>
     Public Sub DefaultMenuLoadsEveryItem()
         Dim messages As List(Of String) = Nothing
-        Dim items = LoadMenu(IO.File.ReadAllText(ProgramFolder.Folder & "/user data/menus/1. Normal.ini"), messages)
+        Dim items = MenuFile.Load(IO.File.ReadAllText(ProgramFolder.Folder & "/user data/menus/1. Normal.ini"), messages)
         Assert.Empty(messages)
         Assert.Equal(17, items.Count)
         Dim network = CType(items(6), ToolStripMenuItem)
@@ -32,7 +19,7 @@ Public Class StartTests
     <Fact>
     Public Sub MenuLinesNestSeparateSizeAndReportErrors()
         Dim messages As List(Of String) = Nothing
-        Dim items = LoadMenu(String.Join(vbCrLf, {
+        Dim items = MenuFile.Load(String.Join(vbCrLf, {
             "// a comment", "# another", "",
             "[popup]Text=Outer", "[IconSize]=Large", "[Exec]Text=Inner,Path=taskmgr.exe", "[sep]", "[end]",
             "[NoSuchType]Text=Broken",

@@ -77,9 +77,8 @@ Public Class TrayTests
         Dim port As Integer = 18931
         Dim server As Process = Nothing
         If version IsNot Nothing Then
-            Dim file As String = Path.Combine(StandInData.Root, "currentVersion")
-            IO.File.WriteAllText(file, version)
-            server = Process.Start("mono", """" & ProgramFolder.Folder & "/UpdateServer.exe"" " & port & " """ & file & """")
+            IO.File.WriteAllText(StandInData.Root & "/web/currentVersion", version)
+            server = Process.Start("mono", """" & ProgramFolder.Folder & "/UpdateServer.exe"" " & port & " """ & StandInData.Root & "/web""")
             Threading.Thread.Sleep(1500)
         End If
         ' as stubs/run routes the program's web requests

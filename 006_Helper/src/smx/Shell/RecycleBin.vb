@@ -25,7 +25,7 @@ Public Class RecycleBin
     End Structure
 
     Private Declare Auto Function SHQueryRecycleBin Lib "shell32.dll" (ByVal pszRootPath As String, ByRef pSHQueryRBInfo As SHQUERYRBINFO) As Integer
-    Private Declare Auto Function SHEmptyRecycleBin Lib "shell32.dll" Alias "SHEmptyRecycleBinA" (ByVal hWnd As IntPtr, ByVal pszRootPath As String, ByVal dwFlags As Integer) As Integer
+    Private Declare Auto Function SHEmptyRecycleBin Lib "shell32.dll" Alias "SHEmptyRecycleBinA" (ByVal hWnd As IntPtr, <MarshalAs(UnmanagedType.LPStr)> ByVal pszRootPath As String, ByVal dwFlags As Integer) As Integer
     Private Declare Auto Function SHUpdateRecycleBinIcon Lib "shell32.dll" () As Long
 
     Public Shared Sub EmptyRecycleBin()

@@ -1,0 +1,262 @@
+Imports smx.MenuSystem
+
+''' <summary>
+''' Each item type of StartMenuEx_Plugins.dll, made from its menu line as the loader makes it,
+''' on the stand-ins' data. Popup is in StartTests, the header's tear-off in SmxTests.
+''' </summary>
+Public Class ItemTests
+
+    Public Sub New()
+        ProgramFolder.Enter()
+        Dim menu = SharedIpc.Menu
+    End Sub
+
+    ''' <summary>Opens the item's submenu as the menu does; gives each entry's text, "header" or "-".</summary>
+    Private Shared Function Opened(ByVal item As ToolStripMenuItem) As String()
+        SharedIpc.OnTrayThread(Sub() CType(item, StartMenuExMenuItem).MenuOpening())
+        Return item.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) If(TypeOf i Is ToolStripSeparator, "-", If(TypeOf i Is StartMenuExHeaderItem, "header", i.Text))).ToArray
+    End Function
+
+    Private Shared Function Child(ByVal item As ToolStripMenuItem, ByVal text As String) As StartMenuExMenuItem
+        Return item.DropDownItems.OfType(Of StartMenuExMenuItem).First(Function(i) i.Text = text)
+    End Function
+
+    ''' <summary>Puts the item on a menu shown on the tray's thread, as the start menu holds it.</summary>
+    Private Shared Function OnShownMenu(ByVal item As ToolStripMenuItem) As ContextMenuStrip
+        Dim strip As ContextMenuStrip = Nothing
+        SharedIpc.OnTrayThread(Sub()
+                                   strip = New ContextMenuStrip
+                                   strip.Items.Add(item)
+                                   strip.Show(0, 0)
+                               End Sub)
+        Return strip
+    End Function
+
+    ''' <summary>Runs a handler on the tray's thread; gives what the stand-ins it reaches print.</summary>
+    Private Shared Function Printed(ByVal handler As Action, ByVal expected As String) As String
+        Return StandardError.During(Sub() SharedIpc.OnTrayThread(handler), expected)
+    End Function
+
+    <Fact>
+    Public Sub ExecStartsItsPathWithTheArguments()
+        Dim made As String = StandInData.Root & "/made-by-exec"
+        Dim exec = MenuFile.Item("[Exec]Text=Touch,Path=touch,Arguments=" & made)
+        SharedIpc.OnTrayThread(AddressOf exec.LeftMouseUp)
+        Assert.True(Desktop.PumpUntil(Function() IO.File.Exists(made)))
+    End Sub
+
+    <Fact>
+    Public Sub FolderListsFoldersThenFilesAndDrags()
+        Dim folder As String = StandInData.Root & "/folder"
+        Directory.CreateDirectory(folder & "/Letters")
+        IO.File.WriteAllText(folder & "/Editor.lnk", "")
+        Dim item = MenuFile.Item("[Folder]Text=Files,Path=" & folder)
+        Assert.Equal({"header", "Letters", "Editor"}, Opened(item))
+        Dim data As New DataObject
+        Assert.True(Child(item, "Editor").ItemDrag(data))
+        Assert.Equal(folder & "/Editor.lnk", data.GetFileDropList()(0))
+    End Sub
+
+    <Fact>
+    Public Sub AllProgramsMergesTheProgramFolders()
+        Dim item = MenuFile.Item("[AllPrograms]Text=All Programs")
+        Assert.Equal({"Notepad", "-", "Accessories", "Games", "Internet", "Windows Update"}, Opened(item))
+        Assert.Equal({"Minesweeper", "Solitaire"}, Opened(Child(item, "Games")))
+    End Sub
+
+    <Fact>
+    Public Sub MyComputerListsTheDrivesAndAsksExplorer()
+        Dim item = MenuFile.Item("[MyComputer]Text=My Computer")
+        Dim drives = Opened(item)
+        Assert.Equal("header", drives(0))
+        Dim root As New IO.DriveInfo("/")
+        Assert.StartsWith("/ (/)" & vbCrLf & "Size: " & smx.FileSystem.FileFunctions.GetByteSizeString(root.TotalSize), drives(1))
+        Assert.Contains("explorer.exe ::{20D04FE0-3AEA-1069-A2D8-08002B30309D}", Printed(AddressOf item.LeftDoubleClick, "explorer.exe"))
+    End Sub
+
+    <Fact>
+    Public Sub RecentDocumentsHasTheClearEntryWithoutARecentFolder()
+        ' Mono gives no Recent folder, so there are no documents to number.
+        Dim item = MenuFile.Item("[RecentDocuments]Text=Recent Documents,Count=10")
+        Assert.Equal({"header", "Clear recent documents", "-"}, Opened(item))
+    End Sub
+
+    <Fact>
+    Public Sub RecycleBinCountsOpensAndEmpties()
+        Dim item = MenuFile.Item("[RecycleBin]Text=Recycle Bin")
+        Dim strip = OnShownMenu(item)
+        Assert.Equal("Recycle Bin Items: 2", item.Text)
+        Assert.Contains("explorer.exe ::{645FF040-5081-101B-9F08-00AA002F954E}", Printed(AddressOf item.LeftMouseUp, "explorer.exe"))
+        SharedIpc.OnTrayThread(AddressOf item.RightMouseUp)
+        Assert.Equal({"Open", "Empty"}, item.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text))
+        SharedIpc.OnTrayThread(AddressOf item.DropDownItems(1).PerformClick)
+        Assert.Empty(Directory.GetFileSystemEntries(StandInData.Shell & "/Recycle Bin"))
+        Assert.Equal("Recycle Bin Items: 0", item.Text)
+        SharedIpc.OnTrayThread(AddressOf item.RightMouseUp)
+        Assert.Equal({"Open"}, item.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text))
+        SharedIpc.OnTrayThread(AddressOf strip.Close)
+    End Sub
+
+    <Fact>
+    Public Sub RunAsksForTheRunDialogOwnedByTheStartButton()
+        Desktop.EnsureTaskbar()
+        Dim item = MenuFile.Item("[Run]Text=Run...")
+        Assert.Contains("Run dialog:  (owner " & smx.Shell.TaskBar.StartButtonHandle.ToInt32, Printed(AddressOf item.LeftMouseUp, "Run dialog"))
+    End Sub
+
+    <Fact>
+    Public Sub PowerEntriesAskThenMakeTheirCall()
+        Dim item = MenuFile.Item("[Power]Text=Shut Down")
+        Assert.Equal({"Log off", "Turn off", "Restart", "-", "Standby", "Hibernate"}, Opened(item))
+        Dim calls As New Dictionary(Of String, String) From {
+            {"Log off", "ExitWindowsEx 0"}, {"Turn off", "ExitWindowsEx 8"}, {"Restart", "ExitWindowsEx 2"},
+            {"Standby", "SetSuspendState 0"}, {"Hibernate", "SetSuspendState 1"}}
+        For Each entry In calls
+            Dim boxes As New MessageBoxes
+            Dim power = Child(item, entry.Key)
+            Assert.Contains(entry.Value, Printed(Sub() boxes.Run(AddressOf power.LeftMouseUp, DialogResult.Yes), entry.Value))
+            Assert.Single(boxes.Texts)
+        Next
+        Dim declined As New MessageBoxes
+        Assert.DoesNotContain("ExitWindowsEx", StandardError.During(Sub() SharedIpc.OnTrayThread(Sub() declined.Run(AddressOf Child(item, "Log off").LeftMouseUp, DialogResult.No)), "-"))
+    End Sub
+
+    <Fact>
+    Public Sub TasksListsTheWindowsAndActsOnThem()
+        Dim window As Form = Nothing
+        SharedIpc.OnTrayThread(Sub()
+                                   window = New Form With {.Text = "Smx task window"}
+                                   window.Show()
+                               End Sub)
+        Desktop.XDoTool("sleep 0.5")
+        Dim item = MenuFile.Item("[Tasks]Text=Tasks")
+        Assert.Contains("Smx task window", Opened(item))
+        Dim task = Child(item, "Smx task window")
+        SharedIpc.OnTrayThread(AddressOf task.LeftMouseUp)
+        Dim topLevel As IntPtr = New smx.Shell.TaskWindows().Windows.Single(Function(w) w.Text = "Smx task window").Handle
+        Assert.True(Desktop.PumpUntil(Function() GetForegroundWindow() = topLevel OrElse GetForegroundWindow() = window.Handle))
+        Assert.Equal({"Close", "Always on top: False"}, Opened(task))
+        SharedIpc.OnTrayThread(AddressOf task.DropDownItems(1).PerformClick)
+        Assert.Equal("Always on top: True", Opened(task)(1))
+        SharedIpc.OnTrayThread(AddressOf task.DropDownItems(0).PerformClick)
+        Assert.True(Desktop.PumpUntil(Function() window.IsDisposed))
+        Assert.Contains("taskmgr.exe", Printed(AddressOf item.LeftDoubleClick, "taskmgr.exe"))
+    End Sub
+
+    <Runtime.InteropServices.DllImport("user32.dll")>
+    Private Shared Function GetForegroundWindow() As IntPtr
+    End Function
+
+    <Fact>
+    Public Sub UserNameShowsTheUser()
+        Assert.Equal(Environment.UserName, MenuFile.Item("[UserName]Text=User").Text)
+    End Sub
+
+    <Fact>
+    Public Sub NetworkInfoListsTheFiguresAndCopiesOne()
+        Dim item = MenuFile.Item("[NetworkInfo]Text=Network Info")
+        Dim lines = Opened(item)
+        Assert.Equal("IP address: " & smx.Networking.NetworkInfo.LocalIP.ToString, lines(1))
+        Assert.Equal({"Bytes transmitted", "Bytes recieved", "Bytes combined"}, lines.Skip(2).Select(Function(l) l.Split(":"c)(0)))
+        Dim copied As String = Nothing
+        SharedIpc.OnTrayThread(Sub()
+                                   item.DropDownItems(1).PerformClick()
+                                   copied = Clipboard.GetText
+                               End Sub)
+        Assert.Equal(lines(1), copied)
+    End Sub
+
+    <Fact>
+    Public Sub NotesKeepTheTextForTheNextOpening()
+        Dim notesFile As String = ProgramFolder.Folder & "/user data/notes.rtf"
+        If IO.File.Exists(notesFile) Then IO.File.Delete(notesFile)
+        Dim editor = Function() As RichTextBox
+                         Dim item = MenuFile.Item("[Notes]Text=Notes")
+                         Dim strip = OnShownMenu(item)
+                         SharedIpc.OnTrayThread(Sub()
+                                                    item.ShowDropDown()
+                                                    Application.DoEvents()
+                                                End Sub)
+                         Dim host = item.DropDownItems.OfType(Of ToolStripControlHost).Single
+                         Dim box = host.Control.Controls.Find("rtbMain", True).OfType(Of RichTextBox).Single
+                         SharedIpc.OnTrayThread(AddressOf strip.Close)
+                         Return box
+                     End Function
+        Dim first = editor()
+        SharedIpc.OnTrayThread(Sub() first.Text = "Call Anna")
+        Assert.True(IO.File.Exists(notesFile))
+        Assert.Equal("Call Anna", editor().Text.TrimEnd)
+    End Sub
+
+    <Fact>
+    Public Sub RssListsTheFeedAndMarksEntries()
+        Dim themes As String = "http://news.example/themes.html"
+        ReadEntries.Remove(themes)
+        Dim item = MenuFile.Item("[RSS]Text=News,URL=file://" & StandInData.Root & "/web/news.rss")
+        ' The item's reader fetches the feed in the background after its timer's first tick.
+        Assert.True(Desktop.PumpUntil(Function() Opened(item).SequenceEqual({"New icon set", "Themes for the start menu"})))
+        Assert.True(item.DropDownItems.Cast(Of ToolStripMenuItem).All(Function(i) i.Checked))
+        Dim other = Child(item, "Themes for the start menu")
+        SharedIpc.OnTrayThread(AddressOf other.RightMouseUp)
+        Assert.False(other.Checked)
+        Assert.True(ReadEntries.Contains(themes))
+        Opened(item)
+        Assert.False(Child(item, "Themes for the start menu").Checked)
+        other = Child(item, "Themes for the start menu")
+        SharedIpc.OnTrayThread(AddressOf other.RightMouseUp)
+        Assert.True(other.Checked)
+        Assert.False(ReadEntries.Contains(themes))
+    End Sub
+
+    ''' <summary>The plug-ins' ReadRSSEntries setting.</summary>
+    Private Shared Function ReadEntries() As Specialized.StringCollection
+        Dim plugins As Reflection.Assembly = Reflection.Assembly.LoadFrom(ProgramFolder.Folder & "/StartMenuEx_Plugins.dll")
+        Dim settings As Object = plugins.GetType("StartMenuEx_Plugins.My.MySettings").GetProperty("Default").GetValue(Nothing)
+        Return CType(settings.GetType.GetProperty("ReadRSSEntries").GetValue(settings), Specialized.StringCollection)
+    End Function
+
+    <Fact>
+    Public Sub ConnectionsListThePhoneBookAndDial()
+        Dim item = MenuFile.Item("[Connections]Text=Connections")
+        Assert.Equal({"header", "Home Dial-Up", "Office VPN", "-", "Show all connections"}, Opened(item))
+        Assert.Contains("rasphone.exe -d Office VPN", Printed(AddressOf Child(item, "Office VPN").LeftMouseUp, "rasphone"))
+    End Sub
+
+    <Fact>
+    Public Sub ControlPanelListsTheAppletsAndStartsControl()
+        Dim item = MenuFile.Item("[ControlPanel]Text=Control Panel")
+        Assert.Equal({"header", "Date and Time", "Display", "Mouse", "Sounds"}, Opened(item))
+        Assert.Contains("Control", Printed(AddressOf item.LeftDoubleClick, "Control"))
+    End Sub
+
+    <Fact>
+    Public Sub NetworkComputersListTheComputersWithTheirShares()
+        Dim item = MenuFile.Item("[NetworkComputers]Text=Network Computers")
+        Assert.Equal({"header", "MEDIA-SERVER", "OFFICE-PC"}, Opened(item))
+        Dim office = Child(item, "OFFICE-PC")
+        Assert.Equal({"Documents", "Printers"}, Opened(office))
+    End Sub
+
+    Private Shared Sub StopMessenger()
+        For Each running In Process.GetProcessesByName("msnmsgr")
+            running.Kill()
+            running.WaitForExit()
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub MessengerLaunchesThenListsTheContacts()
+        StopMessenger()
+        Dim item = MenuFile.Item("[MSNMessenger]Text=Messenger")
+        Assert.Equal({"header", "Launch messenger"}, Opened(item))
+        SharedIpc.OnTrayThread(AddressOf Child(item, "Launch messenger").LeftMouseUp)
+        Try
+            Assert.True(Desktop.PumpUntil(Function() smx.Networking.MSN.IsMessengerRunning))
+            Assert.Equal({"header", "Anna", "Eva", "Carla", "David", "Frank", "Bert"}, Opened(item))
+            Assert.Contains("InstantMessage anna@example.com", Printed(AddressOf Child(item, "Anna").LeftMouseUp, "anna@"))
+        Finally
+            StopMessenger()
+        End Try
+    End Sub
+
+End Class
