@@ -46,6 +46,21 @@ Public Class ItemTests
     End Sub
 
     <Fact>
+    Public Sub ExecGivesTheContextMenuOfItsFile()
+        Dim file As String = StandInData.Root & "/exec-target.txt"
+        IO.File.WriteAllText(file, "")
+        Dim exec = MenuFile.Item("[Exec]Text=Target,Path=" & file)
+        Desktop.XDoTool("mousemove 400 300")
+        Dim shown = SharedIpc.StartOnTrayThread(AddressOf exec.RightMouseUp)
+        Threading.Thread.Sleep(1000)
+        ' the context menu opens at the pointer: Cut, Paste, Delete, Rename
+        Desktop.XDoTool("mousemove 430 355 sleep 0.3 click 1")
+        Assert.True(shown.AsyncWaitHandle.WaitOne(5000))
+        Assert.False(IO.File.Exists(file))
+        Assert.False(exec.Visible)
+    End Sub
+
+    <Fact>
     Public Sub FolderListsFoldersThenFilesAndDrags()
         Dim folder As String = StandInData.Root & "/folder"
         Directory.CreateDirectory(folder & "/Letters")
@@ -254,6 +269,13 @@ Public Class ItemTests
             Assert.True(Desktop.PumpUntil(Function() smx.Networking.MSN.IsMessengerRunning))
             Assert.Equal({"header", "Anna", "Eva", "Carla", "David", "Frank", "Bert"}, Opened(item))
             Assert.Contains("InstantMessage anna@example.com", Printed(AddressOf Child(item, "Anna").LeftMouseUp, "anna@"))
+            ' by group, or online and offline
+            Dim grouped = MenuFile.Item("[MSNMessenger]Text=Messenger,Groups=True")
+            Assert.Equal({"header", "Friends", "Work"}, Opened(grouped))
+            Assert.Equal({"Eva", "David", "Frank"}, Child(grouped, "Work").DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text))
+            Dim byStatus = MenuFile.Item("[MSNMessenger]Text=Messenger,OnlineOffline=True")
+            Assert.Equal({"header", "Online", "Offline"}, Opened(byStatus))
+            Assert.Equal({"Bert"}, Child(byStatus, "Offline").DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text))
         Finally
             StopMessenger()
         End Try

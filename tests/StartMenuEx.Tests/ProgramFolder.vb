@@ -160,9 +160,19 @@ Public Module SharedIpc
 
     ''' <summary>Runs a step on the tray's thread, where the program runs all of its windows.</summary>
     Public Sub OnTrayThread(ByVal stepToRun As Action)
-        Dim container As Control = GetType(StartMenuEx.StartMenu).GetField("containerForm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Menu)
-        container.Invoke(stepToRun)
+        TrayWindow.Invoke(stepToRun)
     End Sub
+
+    ''' <summary>Starts a step on the tray's thread, such as one that waits in a menu of its own, and returns.</summary>
+    Public Function StartOnTrayThread(ByVal stepToRun As Action) As IAsyncResult
+        Return TrayWindow.BeginInvoke(stepToRun)
+    End Function
+
+    Private ReadOnly Property TrayWindow As Control
+        Get
+            Return GetType(StartMenuEx.StartMenu).GetField("containerForm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Menu)
+        End Get
+    End Property
 
     ''' <summary>The program's settings (My.Settings of StartMenuEx).</summary>
     Public ReadOnly Property Settings As Configuration.ApplicationSettingsBase
