@@ -64,7 +64,7 @@ Public Class frmThemeEditor
             Dim fi As New IO.FileInfo(diag.FileName)
             ' The case-insensitive check lets a theme saved elsewhere leave the current theme
             ' setting and the Apply event alone.
-            If fi.DirectoryName.ToLower = themeDir.ToLower() Then
+            If fi.DirectoryName.ToLower = New IO.DirectoryInfo(themeDir).FullName.ToLower() Then
                 ' Strips the extension to get the theme name, e.g. "Blue.smxTheme" gives "Blue".
                 My.Settings.Theme = fi.Name.Replace(fi.Extension, Nothing)
                 My.Settings.Save()

@@ -28,6 +28,31 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub ThemeEditorSaveAsInTheThemesFolderMakesItTheTheme()
+        Dim current As String = SharedIpc.Settings("Theme")
+        Dim file As String = ProgramFolder.Folder & "/user data/themes/green.smxTheme"
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        Using editor As New StartMenuEx.frmThemeEditor
+            editor.Show()
+            ' Mono's save dialog, in the themes folder: the name typed in its file name box, then Save.
+            Dim answer As New Timer With {.Interval = 200}
+            AddHandler answer.Tick, Sub()
+                                        Dim dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Controls.OfType(Of Button).Any(Function(b) b.Text = "Save"))
+                                        If dialog Is Nothing Then Exit Sub
+                                        answer.Stop()
+                                        dialog.Controls.OfType(Of ComboBox).Single(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = "green"
+                                        dialog.Controls.OfType(Of Button).Single(Function(b) b.Text = "Save").PerformClick()
+                                    End Sub
+            answer.Start()
+            Part(editor, "btnSaveAs").PerformClick()
+            Assert.True(IO.File.Exists(file))
+            Assert.Equal("green", SharedIpc.Settings("Theme"))
+        End Using
+        SharedIpc.Settings("Theme") = current
+        IO.File.Delete(file)
+    End Sub
+
+    <Fact>
     Public Sub MenuEditorListsPluginTypesAndSaves()
         SharedIpc.OnTrayThread(Sub()
             Using editor As New StartMenuEx.frmMenuEditor
