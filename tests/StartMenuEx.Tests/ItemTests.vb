@@ -70,6 +70,11 @@ Public Class ItemTests
         Dim data As New DataObject
         Assert.True(Child(item, "Editor").ItemDrag(data))
         Assert.Equal(folder & "/Editor.lnk", data.GetFileDropList()(0))
+        ' a #TOKEN# becomes its special folder, and a trailing backslash is dropped
+        Dim common = MenuFile.Item("[Folder]Text=Data,Path=#COMMONAPPLICATIONDATA#\smx\")
+        Dim dropped As New DataObject
+        common.ItemDrag(dropped)
+        Assert.Equal(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\smx", dropped.GetFileDropList()(0))
     End Sub
 
     <Fact>
@@ -221,6 +226,11 @@ Public Class ItemTests
         SharedIpc.OnTrayThread(AddressOf other.RightMouseUp)
         Assert.True(other.Checked)
         Assert.False(ReadEntries.Contains(themes))
+        ' a double click reads the feed again
+        Dim feed As String = StandInData.Root & "/web/news.rss"
+        IO.File.WriteAllText(feed, IO.File.ReadAllText(feed).Replace("</channel>", "<item><title>Version 2</title><link>http://news.example/2.html</link></item></channel>"))
+        SharedIpc.OnTrayThread(AddressOf item.LeftDoubleClick)
+        Assert.True(Desktop.PumpUntil(Function() Opened(item).Contains("Version 2")))
     End Sub
 
     ''' <summary>The plug-ins' ReadRSSEntries setting.</summary>
