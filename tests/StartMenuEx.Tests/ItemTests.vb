@@ -78,10 +78,11 @@ Public Class ItemTests
     End Sub
 
     <Fact>
-    Public Sub AllProgramsMergesTheProgramFolders()
+    Public Sub AllProgramsMergesTheProgramFoldersAndStartsAProgram()
         Dim item = MenuFile.Item("[AllPrograms]Text=All Programs")
         Assert.Equal({"Notepad", "-", "Accessories", "Games", "Internet", "Windows Update"}, Opened(item))
         Assert.Equal({"Minesweeper", "Solitaire"}, Opened(Child(item, "Games")))
+        Assert.Contains("Started Notepad", Printed(AddressOf Child(item, "Notepad").LeftMouseUp, "Notepad"))
     End Sub
 
     <Fact>
