@@ -280,6 +280,14 @@ Public Class ItemTests
             Assert.True(Desktop.PumpUntil(Function() smx.Networking.MSN.IsMessengerRunning))
             Assert.Equal({"header", "Anna", "Eva", "Carla", "David", "Frank", "Bert"}, Opened(item))
             Assert.Contains("InstantMessage anna@example.com", Printed(AddressOf Child(item, "Anna").LeftMouseUp, "anna@"))
+            ' a right click gives the contact's actions
+            Dim strip = OnShownMenu(item)
+            SharedIpc.OnTrayThread(AddressOf item.ShowDropDown)
+            Dim anna = Child(item, "Anna")
+            SharedIpc.OnTrayThread(AddressOf anna.RightMouseUp)
+            Assert.Equal("Start a video conversation", anna.DropDownItems(1).Text)
+            Assert.Contains("StartVideo anna@example.com", Printed(AddressOf anna.DropDownItems(1).PerformClick, "StartVideo"))
+            SharedIpc.OnTrayThread(AddressOf strip.Close)
             ' by group, or online and offline
             Dim grouped = MenuFile.Item("[MSNMessenger]Text=Messenger,Groups=True")
             Assert.Equal({"header", "Friends", "Work"}, Opened(grouped))
