@@ -50,12 +50,27 @@ Public Class ItemTests
         Dim file As String = StandInData.Root & "/exec-target.txt"
         IO.File.WriteAllText(file, "")
         Dim exec = MenuFile.Item("[Exec]Text=Target,Path=" & file)
+        ' The context menu opens at the pointer: Cut, Paste, Delete, Rename. Where Delete lies is
+        ' taken from a menu of the same entries, as the fonts here lay it out.
+        Dim deleteAt As Point
+        SharedIpc.OnTrayThread(Sub()
+                                   Using sample As New ContextMenuStrip
+                                       For Each verb As String In {"Cut", "Paste", "Delete", "Rename"}
+                                           sample.Items.Add(verb)
+                                       Next
+                                       sample.Show(400, 300)
+                                       Dim bounds As Rectangle = sample.Items(2).Bounds
+                                       deleteAt = sample.PointToScreen(New Point(bounds.X + bounds.Width \ 2, bounds.Y + bounds.Height \ 2))
+                                       sample.Close()
+                                   End Using
+                               End Sub)
         Desktop.XDoTool("mousemove 400 300")
         Dim shown = SharedIpc.StartOnTrayThread(AddressOf exec.RightMouseUp)
         Threading.Thread.Sleep(1000)
-        ' the context menu opens at the pointer: Cut, Paste, Delete, Rename
-        Desktop.XDoTool("mousemove 430 355 sleep 0.3 click 1")
-        Assert.True(shown.AsyncWaitHandle.WaitOne(5000))
+        Desktop.XDoTool("mousemove " & deleteAt.X & " " & deleteAt.Y & " sleep 0.3 click 1")
+        ' a missed click closes the menu, so the tray's thread goes on
+        If Not shown.AsyncWaitHandle.WaitOne(5000) Then Desktop.XDoTool("key Escape mousemove 5 5 click 1")
+        Assert.True(shown.IsCompleted)
         Assert.False(IO.File.Exists(file))
         Assert.False(exec.Visible)
     End Sub
