@@ -11,9 +11,14 @@ Public Class ItemTests
         Dim menu = SharedIpc.Menu
     End Sub
 
-    ''' <summary>Opens the item's submenu as the menu does; gives each entry's text, "header" or "-".</summary>
+    ''' <summary>Opens the item's submenu as the menu does; gives its entries.</summary>
     Private Shared Function Opened(ByVal item As ToolStripMenuItem) As String()
         SharedIpc.OnTrayThread(Sub() CType(item, StartMenuExMenuItem).MenuOpening())
+        Return Entries(item)
+    End Function
+
+    ''' <summary>The text of each entry of the item's submenu, "header" or "-".</summary>
+    Private Shared Function Entries(ByVal item As ToolStripMenuItem) As String()
         Return item.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) If(TypeOf i Is ToolStripSeparator, "-", If(TypeOf i Is StartMenuExHeaderItem, "header", i.Text))).ToArray
     End Function
 
@@ -124,12 +129,12 @@ Public Class ItemTests
         Assert.Equal("Recycle Bin Items: 2", item.Text)
         Assert.Contains("explorer.exe ::{645FF040-5081-101B-9F08-00AA002F954E}", Printed(AddressOf item.LeftMouseUp, "explorer.exe"))
         SharedIpc.OnTrayThread(AddressOf item.RightMouseUp)
-        Assert.Equal({"Open", "Empty"}, item.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text))
+        Assert.Equal({"Open", "Empty"}, Entries(item))
         SharedIpc.OnTrayThread(AddressOf item.DropDownItems(1).PerformClick)
         Assert.Empty(Directory.GetFileSystemEntries(StandInData.Shell & "/Recycle Bin"))
         Assert.Equal("Recycle Bin Items: 0", item.Text)
         SharedIpc.OnTrayThread(AddressOf item.RightMouseUp)
-        Assert.Equal({"Open"}, item.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text))
+        Assert.Equal({"Open"}, Entries(item))
         SharedIpc.OnTrayThread(AddressOf strip.Close)
     End Sub
 
@@ -154,7 +159,7 @@ Public Class ItemTests
             Assert.Single(boxes.Texts)
         Next
         Dim declined As New MessageBoxes
-        Assert.DoesNotContain("ExitWindowsEx", StandardError.During(Sub() SharedIpc.OnTrayThread(Sub() declined.Run(AddressOf Child(item, "Log off").LeftMouseUp, DialogResult.No)), "-"))
+        Assert.DoesNotContain("ExitWindowsEx", Printed(Sub() declined.Run(AddressOf Child(item, "Log off").LeftMouseUp, DialogResult.No), "-"))
     End Sub
 
     <Fact>
@@ -228,7 +233,8 @@ Public Class ItemTests
     Public Sub RssListsTheFeedAndMarksEntries()
         Dim themes As String = "http://news.example/themes.html"
         ReadEntries.Remove(themes)
-        Dim item = MenuFile.Item("[RSS]Text=News,URL=file://" & StandInData.Root & "/web/news.rss")
+        Dim feed As String = StandInData.Root & "/web/news.rss"
+        Dim item = MenuFile.Item("[RSS]Text=News,URL=file://" & feed)
         ' The item's reader fetches the feed in the background after its timer's first tick.
         Assert.True(Desktop.PumpUntil(Function() Opened(item).SequenceEqual({"New icon set", "Themes for the start menu"})))
         Assert.True(item.DropDownItems.Cast(Of ToolStripMenuItem).All(Function(i) i.Checked))
@@ -243,7 +249,6 @@ Public Class ItemTests
         Assert.True(other.Checked)
         Assert.False(ReadEntries.Contains(themes))
         ' a double click reads the feed again
-        Dim feed As String = StandInData.Root & "/web/news.rss"
         IO.File.WriteAllText(feed, IO.File.ReadAllText(feed).Replace("</channel>", "<item><title>Version 2</title><link>http://news.example/2.html</link></item></channel>"))
         SharedIpc.OnTrayThread(AddressOf item.LeftDoubleClick)
         Assert.True(Desktop.PumpUntil(Function() Opened(item).Contains("Version 2")))
@@ -306,10 +311,10 @@ Public Class ItemTests
             ' by group, or online and offline
             Dim grouped = MenuFile.Item("[MSNMessenger]Text=Messenger,Groups=True")
             Assert.Equal({"header", "Friends", "Work"}, Opened(grouped))
-            Assert.Equal({"Eva", "David", "Frank"}, Child(grouped, "Work").DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text))
+            Assert.Equal({"Eva", "David", "Frank"}, Entries(Child(grouped, "Work")))
             Dim byStatus = MenuFile.Item("[MSNMessenger]Text=Messenger,OnlineOffline=True")
             Assert.Equal({"header", "Online", "Offline"}, Opened(byStatus))
-            Assert.Equal({"Bert"}, Child(byStatus, "Offline").DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text))
+            Assert.Equal({"Bert"}, Entries(Child(byStatus, "Offline")))
         Finally
             StopMessenger()
         End Try
