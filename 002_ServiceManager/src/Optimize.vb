@@ -108,13 +108,11 @@ Public Class Optimize
     End Sub
     ''' <summary>
     ''' A value of -1 disables the box, and Butok_Click then skips that service. A value of 4 checks
-    ''' the box. No value ever unchecks it.
+    ''' the box.
     ''' </summary>
     Sub detect(ByVal CB As CheckBox, ByVal value As Integer)
         CB.Enabled = value > -1 'Neu key ko ton tai tik to mo , va auto , de bat service ko dau , 
-        If value = 4 Then
-            CB.Checked = True 'DIsable thi dau tik la man
-        End If
+        CB.Checked = value = 4 'DIsable thi dau tik la man
     End Sub
 
     Private Sub Butok_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Butok.Click

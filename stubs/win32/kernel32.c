@@ -1,5 +1,5 @@
 /* Stand-in for Windows' kernel32.dll (shared/win32-standin.md): INI files, memory status,
- * process and thread ids, the global atom table. */
+ * working set requests (printed), process and thread ids, the global atom table. */
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
@@ -125,7 +125,11 @@ void GlobalMemoryStatus(MEMORYSTATUS *m) {
     m->dwTotalVirtual = clamp(total + swap); m->dwAvailVirtual = clamp(avail + swapfree);
 }
 
-int SetProcessWorkingSetSize(long process, long min, long max) { (void)process; (void)min; (void)max; return 1; }
+/* Nothing is trimmed here: the request is printed. */
+int SetProcessWorkingSetSize(long process, int min, int max) {
+    fprintf(stderr, "SetProcessWorkingSetSize %ld %d %d\n", process, min, max);
+    return 1;
+}
 long GetCurrentProcess(void) { return -1; }
 int GetCurrentThreadId(void) { return (int)syscall(SYS_gettid); }
 

@@ -1,9 +1,13 @@
 /* Stand-in for Windows' shell32.dll (also as Shell32): the recycle bin ($SMX_SHELL/Recycle Bin),
  * the Run dialog (ordinal 61, mapped in smx.dll.config), icons and file types. */
+#define _GNU_SOURCE
 #include "shellroot.h"
 #include <dirent.h>
 #include <unistd.h>
 #include <stdint.h>
+#include <dlfcn.h>
+#include <malloc.h>
+#include <sys/mman.h>
 
 #pragma pack(push, 1)
 typedef struct { int cbSize; int64_t i64Size; int64_t i64NumItems; } SHQUERYRBINFO;
@@ -54,8 +58,33 @@ int SHRunDialog(int owner, int u1, int u2, const char *title, const char *prompt
     return 0;
 }
 
-/* No icons: the caller keeps the handle in a 32-bit Integer, which can't hold a 64-bit one. */
-int ExtractIconEx(const char *file, int index, int *large, int *small, int n) { (void)file; (void)index; (void)large; (void)small; (void)n; return 0; }
+/* One blank icon for every file that exists. The caller keeps the handle in a 32-bit Integer:
+ * under Mono, Icon.FromHandle hands it to libgdiplus's GdipCreateBitmapFromHICON, which clones
+ * the GpBitmap it points to, so a copy of a blank 32x32 GpBitmap in memory mapped below 2 GB
+ * (MAP_32BIT) is a handle that fits. */
+static int blank_icon(void) {
+    static int icon;
+    struct { unsigned int version; void *callback; int no_thread, no_codecs; } input = { 1, NULL, 0, 0 };
+    unsigned long token; void *bmp = NULL, *copy;
+    void *gdip = icon ? NULL : dlopen("libgdiplus.so.0", RTLD_NOW);
+    int (*startup)(unsigned long *, void *, void *) = gdip ? dlsym(gdip, "GdiplusStartup") : NULL;
+    int (*create)(int, int, int, int, void *, void **) = gdip ? dlsym(gdip, "GdipCreateBitmapFromScan0") : NULL;
+    if (startup && create && !startup(&token, &input, NULL) && !create(32, 32, 0, 0x26200A, NULL, &bmp)) {
+        copy = mmap(NULL, malloc_usable_size(bmp), PROT_READ | PROT_WRITE, MAP_PRIVATE | MAP_ANONYMOUS | MAP_32BIT, -1, 0);
+        if (copy != MAP_FAILED) { memcpy(copy, bmp, malloc_usable_size(bmp)); icon = (int)(long)copy; }
+    }
+    return icon;
+}
+int ExtractIconEx(const char *file, int index, int *large, int *small, int n) {
+    char path[4096]; struct stat st; int icon;
+    (void)index;
+    snprintf(path, sizeof path, "%s", file ? file : "");
+    for (char *c = path; *c; c++) if (*c == '\\') *c = '/';
+    if (n < 1 || stat(path, &st) || !(icon = blank_icon())) return 0;
+    if (large) *large = icon;
+    if (small) *small = icon;
+    return 1;
+}
 int ExtractIconExA(const char *file, int index, int *large, int *small, int n) { return ExtractIconEx(file, index, large, small, n); }
 /* No type names. */
 long SHGetFileInfoW(const void *path, int attrs, void *info, int size, int flags) { (void)path; (void)attrs; (void)info; (void)size; (void)flags; return 0; }

@@ -32,8 +32,12 @@ Public Class ServiceManagerTests
         Assert.Equal(System.ServiceProcess.ServiceController.GetServices.Length, all.Count)
         Dim telnet As ListViewItem = all.First(Function(i) i.Text = "Telnet")
         Assert.Equal("tlntsvr", telnet.SubItems(5).Text)
-        ' a service whose program file exists takes the row's Catch branch (no icon here) and still ends with its name
-        Assert.Equal("spooler", all.First(Function(i) i.Text = "Print Spooler").SubItems(5).Text)
+        ' a service whose program file exists lists its start type, path, validity and icon
+        Dim spooler As ListViewItem = all.First(Function(i) i.Text = "Print Spooler")
+        Assert.Equal({form.startup(2), ProgramFolder.Folder & "/svchost.exe -k spooler", "Hợp lệ", "spooler"}, {2, 3, 4, 5}.Select(Function(c) spooler.SubItems(c).Text))
+        Assert.Equal("svchost.exe", spooler.ImageKey)
+        Assert.Contains(Group(form, "microsoft"), Function(i) i.Text = "Print Spooler")
+        Assert.Equal({"Update Server"}, Group(form, "other").Select(Function(i) i.Text))
         Dim stopped = Group(form, "stop")
         Assert.All(stopped, Sub(i) Assert.Equal("Stopped", i.SubItems(1).Text))
         Assert.Equal(all.Where(Function(i) i.SubItems(1).Text = "Stopped").Count, stopped.Count)
@@ -81,8 +85,11 @@ Public Class ServiceManagerTests
         Part(dialog, "Butok").PerformClick()
         Assert.Equal(4, Microsoft.Win32.Registry.GetValue(ServicesKey & "spooler", "Start", Nothing))
         Assert.Equal(2, Microsoft.Win32.Registry.GetValue(ServicesKey & "themes", "Start", Nothing))
-        ' Best settings: Messenger is one of the services it disables
+        ' Best settings: Messenger is one of the services it disables; Windows defaults sets Print Spooler back to automatic, and its box follows
         Part(dialog, "Butgeneral").PerformClick()
+        Part(dialog, "Butdf").PerformClick()
+        Assert.Equal(2, Microsoft.Win32.Registry.GetValue(ServicesKey & "spooler", "Start", Nothing))
+        Assert.False(Part(dialog, "CBSpooler").Checked)
         dialog.Close()
         form.Refresh()
         Assert.Equal(form.startup(4), Row(form, "Messenger").SubItems(2).Text)
