@@ -15,6 +15,8 @@ Module UpdateServer
                 Dim stream As NetworkStream = client.GetStream()
                 Dim reader As New IO.StreamReader(stream)
                 Dim request As String = reader.ReadLine()
+                ' A connection that sends no request (a port probe) gets no answer.
+                If request Is Nothing Then Continue Do
                 Do While Not String.IsNullOrEmpty(reader.ReadLine())
                 Loop
                 Console.Error.WriteLine("update server: " & request)

@@ -8,10 +8,29 @@
 #include <unistd.h>
 #include <pthread.h>
 #include <sys/syscall.h>
+#include <sys/stat.h>
+#include <dirent.h>
 
+/* The path with '/' for '\\'. Windows' file system ignores case: when the path is missing, each
+ * part that is missing is matched ignoring case against the names of its folder. */
 static char *unix_path(const char *p) {
-    char *s = strdup(p ? p : "");
+    char *s = strdup(p ? p : ""), *part = s, *end, *dir;
+    struct stat st; struct dirent *e; DIR *d;
     for (char *c = s; *c; c++) if (*c == '\\') *c = '/';
+    if (!stat(s, &st)) return s;
+    while (*part == '/') part++;
+    while (*part) {
+        if ((end = strchr(part, '/'))) *end = 0;
+        dir = part == s ? strdup(".") : strndup(s, part - s);
+        if (stat(s, &st) && (d = opendir(dir))) {
+            while ((e = readdir(d))) if (!strcasecmp(e->d_name, part)) { memcpy(part, e->d_name, strlen(part)); break; }
+            closedir(d);
+        }
+        free(dir);
+        if (!end) break;
+        *end = '/';
+        part = end + 1;
+    }
     return s;
 }
 static char *trim(char *s) {

@@ -28,6 +28,17 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub ThemeFileNamedInCapitalsLoadsItsColours()
+        Dim themes As String = Application.StartupPath & "\user data\themes\"
+        IO.File.Copy(themes & "-=Smx Classic=-.smxTheme", ProgramFolder.Folder & "/user data/themes/Navy.SMXTHEME")
+        Try
+            Assert.Equal(Colours(smx.Themes.Theme.Load(themes & "-=Smx Classic=-.smxTheme")), Colours(smx.Themes.Theme.Load(themes & "Navy.smxTheme")))
+        Finally
+            IO.File.Delete(ProgramFolder.Folder & "/user data/themes/Navy.SMXTHEME")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ThemeEditorSaveAsInTheThemesFolderMakesItTheTheme()
         Dim current As String = SharedIpc.Settings("Theme")
         Dim file As String = ProgramFolder.Folder & "/user data/themes/green.smxTheme"
@@ -73,6 +84,27 @@ Public Class EditorTests
             SharedIpc.Menu.LoadMenu()
                                End Sub)
         IO.File.Delete(ProgramFolder.Folder & "/user data/menus/3. Saved.ini")
+    End Sub
+
+    <Fact>
+    Public Sub MenuEditorUndoAndRedoStepOneEditEach()
+        SharedIpc.OnTrayThread(Sub()
+            Using editor As New StartMenuEx.frmMenuEditor
+                editor.Show()
+                Dim text As RichTextBox = Part(editor, "rtbMain")
+                Dim loaded As String = text.Text
+                ' Mono's Rtf, which an undo step sets, ends the text with a line break
+                text.Text = "[Run]Text=Run..."
+                text.Text = "[Power]Text=Power"
+                Part(editor, "btnUndo").PerformClick()
+                Assert.Equal("[Run]Text=Run...", text.Text.TrimEnd)
+                Part(editor, "btnUndo").PerformClick()
+                Assert.Equal(loaded.TrimEnd, text.Text.TrimEnd)
+                Part(editor, "btnRedo").PerformClick()
+                Assert.Equal("[Run]Text=Run...", text.Text.TrimEnd)
+                text.Text = loaded
+            End Using
+                               End Sub)
     End Sub
 
     <Fact>

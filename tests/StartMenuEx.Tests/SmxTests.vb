@@ -22,6 +22,15 @@ Public Class SmxTests
     End Sub
 
     <Fact>
+    Public Sub DebugWindowShowsALineWrittenWhileOpen()
+        smx.Debugging.DebugLog.ShowDebugWindow()
+        Dim window As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.GetType.Name = "frmDebug")
+        smx.Debugging.DebugLog.WriteLine("written while the window is open")
+        Assert.Contains("written while the window is open", window.Controls.OfType(Of TextBox).Single.Text)
+        window.Close()
+    End Sub
+
+    <Fact>
     Public Sub HeaderClickTearsTheSubmenuOff()
         Dim item As New ToolStripMenuItem("Programs")
         item.DropDownItems.Add(New smx.MenuSystem.StartMenuExHeaderItem())

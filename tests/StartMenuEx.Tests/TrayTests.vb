@@ -49,6 +49,12 @@ Public Class TrayTests
             menus.DropDownItems.Cast(Of ToolStripItem).First(Function(i) i.Text = "2. Small").PerformClick()
             menus.HideDropDown()
             Assert.Equal("2. Small", SharedIpc.Settings("Menu"))
+            ' the saved file gives a new start the other settings' defaults
+            Dim fresh = CType(Activator.CreateInstance(SharedIpc.Settings.GetType), Configuration.ApplicationSettingsBase)
+            Assert.Equal("2. Small", fresh("Menu"))
+            For Each p As Configuration.SettingsProperty In fresh.Properties
+                If p.Name <> "Menu" Then Assert.Equal(ComponentModel.TypeDescriptor.GetConverter(p.PropertyType).ConvertFromInvariantString(p.DefaultValue), fresh(p.Name))
+            Next
             Assert.Equal({"Run", "ToolStripSeparator", "Power"}, SharedIpc.Menu.Items.Cast(Of ToolStripItem).Select(Function(i) i.GetType.Name))
             ' back to the default menu, the way it was chosen
             menus.ShowDropDown()

@@ -250,11 +250,12 @@ Namespace smx.Controls
         End Sub
 
         ''' <summary>
-        ''' Undo is possible once at least one entry sits before undoLocation.
+        ''' Entry undoLocation - 1 holds the text as it is now, so undo is possible once another
+        ''' entry sits before it.
         ''' </summary>
         Public Function CanUndo2() As Boolean
             If undoHistory Is Nothing Then Return False
-            If undoHistory.Count > 0 And undoLocation <> 0 Then Return True
+            If undoHistory.Count > 0 And undoLocation > 1 Then Return True
             Return False
         End Function
         Public Function CanRedo2() As Boolean
@@ -266,7 +267,7 @@ Namespace smx.Controls
         Public Sub Undo2()
             If CanUndo2() = False Then Exit Sub
             mustAddAction = False
-            undoHistory(undoLocation - 1).Apply() 'undoes all undo information at the undoLocation
+            undoHistory(undoLocation - 2).Apply() 'applies the text before the one at the undoLocation
             undoLocation = undoLocation - 1 'decrases undoLocation
             mustAddAction = True
         End Sub
@@ -282,10 +283,10 @@ Namespace smx.Controls
         ''' </summary>
         Private Sub AddAction()
             If undoHistory Is Nothing Then undoHistory = New List(Of UndoInfo)
-            ' Trims the list to undoLocation + 1 entries. With 5 entries and undoLocation 2,
-            ' entries 3 and 4 are removed, the new snapshot becomes entry 3, and undoLocation
+            ' Trims the list to undoLocation entries. With 5 entries and undoLocation 2,
+            ' entries 2 to 4 are removed, the new snapshot becomes entry 2, and undoLocation
             ' becomes 3.
-            While (undoHistory.Count - 1) > undoLocation
+            While undoHistory.Count > undoLocation
                 undoHistory.RemoveAt(undoHistory.Count - 1) 'deletes undo information located after the undoLocation
             End While
 

@@ -15,6 +15,7 @@ Namespace smx.Debugging
             ' Each call builds a new string holding the whole log, so the cost of a write grows
             ' with the log's length.
             _debug &= line & vbCrLf
+            RaiseEvent Changed()
         End Sub
 
         Private Shared debugWindow As frmDebug
