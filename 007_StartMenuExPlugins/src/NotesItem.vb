@@ -127,6 +127,14 @@ Friend Class NotesItem
         ReloadToolBar()
     End Sub
 
+    ''' <summary>
+    ''' While the menu is open, Mono sends typed keys to the menu unless the editor has focus,
+    ''' which a click does not give it.
+    ''' </summary>
+    Private Sub rtbMain_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles rtbMain.MouseDown
+        rtbMain.Focus()
+    End Sub
+
     Private Sub rtbMain_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rtbMain.TextChanged
         ' Saves on every change; it is skipped while blnInit is set so that loading the file does
         ' not write it straight back.

@@ -73,17 +73,32 @@ Public Class RecycleBin
 		Me.ShowDropDown()
 	End Sub
 
+	Private plainText As String
+
+	''' <summary>
+	''' Mono lays an item out by the text last given to the base setter: when the owning menu
+	''' opens, it is given the counted text.
+	''' </summary>
+	Private Sub RecycleBin_OwnerChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.OwnerChanged
+		Dim menu As ToolStripDropDown = TryCast(Owner, ToolStripDropDown)
+		If menu IsNot Nothing Then AddHandler menu.Opening, AddressOf Menu_Opening
+	End Sub
+	Private Sub Menu_Opening(ByVal sender As Object, ByVal e As EventArgs)
+		MyBase.Text = Me.Text
+	End Sub
+
 	Public Overrides Property Text() As String
 		Get
 			' The stored text is followed by the localized "Items" template with %ITEMCOUNT%
 			' and %SIZE% filled in. With 3 items, "(%ITEMCOUNT% items)" becomes "(3 items)".
 			' The bin is queried once per placeholder.
-			Return MyBase.Text & " " & smx.Language.Language.GetString("RECYCLEBIN", "Items").Replace("%ITEMCOUNT%", smx.Shell.RecycleBin.GetRecycleBinInfo.Items.ToString). _
+			Return (plainText & "").Replace("&", "&&") & " " & smx.Language.Language.GetString("RECYCLEBIN", "Items").Replace("%ITEMCOUNT%", smx.Shell.RecycleBin.GetRecycleBinInfo.Items.ToString). _
 			   Replace("%SIZE%", smx.FileSystem.FileFunctions.GetByteSizeString(smx.Shell.RecycleBin.GetRecycleBinInfo.Bytes))
 		End Get
 		Set(ByVal value As String)
 			' Only the plain text is stored. Writing back a value read from the getter would
 			' add the count part twice.
+			plainText = value
 			MyBase.Text = value
 		End Set
 	End Property

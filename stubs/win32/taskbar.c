@@ -19,7 +19,9 @@ int main(void) {
     XStoreName(d, button, "start");
     Atom dock = XInternAtom(d, "_NET_WM_WINDOW_TYPE_DOCK", False);
     XChangeProperty(d, bar, XInternAtom(d, "_NET_WM_WINDOW_TYPE", False), XA_ATOM, 32, PropModeReplace, (unsigned char *)&dock, 1);
-    XSelectInput(d, button, ExposureMask);
+    /* Like the Start button on Windows, it takes its press, and so the release that follows it
+     * (X grabs the pointer for it until then): the release never reaches the menu opened over it. */
+    XSelectInput(d, button, ExposureMask | ButtonPressMask | ButtonReleaseMask);
     XMapWindow(d, button);
     XMapWindow(d, bar);
     GC gc = XCreateGC(d, button, 0, NULL);

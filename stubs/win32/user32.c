@@ -47,11 +47,23 @@ int GetWindowRect(unsigned long w, RECT *r) {
     return 1;
 }
 
+static long card_prop(Display *d, Window w, const char *prop, long fallback);
+
+/* The deepest viewable window at the root point. As on Windows, a fully transparent window
+ * (_NET_WM_WINDOW_OPACITY 0) is passed through, to the window below it. */
 unsigned long WindowFromPoint(POINT p) {
-    Display *d = dpy(); Window w, child; int x, y;
+    Display *d = dpy(); Window w, found, root, parent, child, *kids = NULL; unsigned int n; int x, y; XWindowAttributes a;
     if (!d) return 0;
-    w = DefaultRootWindow(d);
-    while (XTranslateCoordinates(d, DefaultRootWindow(d), w, p.x, p.y, &x, &y, &child) && child) w = child;
+    for (w = DefaultRootWindow(d); XQueryTree(d, w, &root, &parent, &kids, &n); w = found) {
+        found = 0;
+        for (int i = (int)n - 1; i >= 0 && !found; i--)
+            if (XGetWindowAttributes(d, kids[i], &a) && a.map_state == IsViewable
+                && XTranslateCoordinates(d, root, kids[i], p.x, p.y, &x, &y, &child)
+                && x >= 0 && y >= 0 && x < a.width && y < a.height && card_prop(d, kids[i], "_NET_WM_WINDOW_OPACITY", 1))
+                found = kids[i];
+        if (kids) XFree(kids);
+        if (!found) break;
+    }
     return w;
 }
 
@@ -296,7 +308,8 @@ int GetWindowLongA(unsigned long w, int index) {
         return (a.map_state == IsViewable ? 0x10000000 : 0) | 0x00C00000;
     if (index == -20) { /* GWL_EXSTYLE */
         long type = card_prop(d, w, "_NET_WM_WINDOW_TYPE", 0);
-        int tool = a.override_redirect || (type && (Atom)type == XInternAtom(d, "_NET_WM_WINDOW_TYPE_DOCK", False));
+        int tool = a.override_redirect || (type && (Atom)type == XInternAtom(d, "_NET_WM_WINDOW_TYPE_DOCK", False))
+            || ((Atom)type == XInternAtom(d, "_NET_WM_WINDOW_TYPE_UTILITY", False) && has_state(d, w, "_NET_WM_STATE_SKIP_TASKBAR"));
         return (tool ? 0x80 : 0x40000) | (is_topmost(w) ? 0x8 : 0);
     }
     return 0;

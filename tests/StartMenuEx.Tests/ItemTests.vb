@@ -2,7 +2,7 @@ Imports smx.MenuSystem
 
 ''' <summary>
 ''' Each item type of StartMenuEx_Plugins.dll, made from its menu line as the loader makes it,
-''' on the stand-ins' data. Popup is in StartTests, the header's tear-off in SmxTests.
+''' on the stand-ins' data. Popup is in StartTests.
 ''' </summary>
 Public Class ItemTests
 
@@ -36,6 +36,13 @@ Public Class ItemTests
                                End Sub)
         Return strip
     End Function
+
+    ''' <summary>Moves the pointer onto a shown entry, then gives xdotool the rest of the input (click 1, type ...).</summary>
+    Private Shared Sub AtEntry(ByVal entry As ToolStripItem, ByVal input As String)
+        Dim at As Point
+        SharedIpc.OnTrayThread(Sub() at = entry.Owner.PointToScreen(New Point(entry.Bounds.X + entry.Bounds.Width \ 2, entry.Bounds.Y + entry.Bounds.Height \ 2)))
+        Desktop.XDoTool("mousemove " & at.X & " " & at.Y & " sleep 0.5 " & input & " sleep 0.5")
+    End Sub
 
     ''' <summary>Runs a handler on the tray's thread; gives what the stand-ins it reaches print.</summary>
     Private Shared Function Printed(ByVal handler As Action, ByVal expected As String) As String
@@ -116,6 +123,25 @@ Public Class ItemTests
     End Sub
 
     <Fact>
+    Public Sub HeaderTearsTheSubmenuOffWithItsTitleAndKeepsItAfterAClick()
+        Dim folder As String = StandInData.Root & "/tear-off"
+        Directory.CreateDirectory(folder & "/Letters")
+        IO.File.WriteAllText(folder & "/notes.txt", "")
+        Dim item = MenuFile.Item("[Folder]Text=Papers,Path=" & folder)
+        Dim strip = OnShownMenu(item)
+        SharedIpc.OnTrayThread(AddressOf item.ShowDropDown)
+        AtEntry(item.DropDownItems(0), "click 1")
+        Dim tearOff As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Text = "Papers")
+        Dim list As ToolStrip = tearOff.Controls.OfType(Of ToolStrip).Single
+        Assert.Equal({"Letters", "notes.txt"}, list.Items.Cast(Of ToolStripItem).Select(Function(i) i.Text))
+        AtEntry(list.Items(1), "click 1")
+        Assert.True(list.Visible)
+        Assert.Equal(2, list.Items.Count)
+        SharedIpc.OnTrayThread(AddressOf tearOff.Close)
+        SharedIpc.OnTrayThread(AddressOf strip.Close)
+    End Sub
+
+    <Fact>
     Public Sub RecentDocumentsHasTheClearEntryWithoutARecentFolder()
         ' Mono gives no Recent folder, so there are no documents to number.
         Dim item = MenuFile.Item("[RecentDocuments]Text=Recent Documents,Count=10")
@@ -127,14 +153,17 @@ Public Class ItemTests
         Dim item = MenuFile.Item("[RecycleBin]Text=Recycle Bin")
         Dim strip = OnShownMenu(item)
         Assert.Equal("Recycle Bin Items: 2", item.Text)
-        Assert.Contains("explorer.exe ::{645FF040-5081-101B-9F08-00AA002F954E}", Printed(AddressOf item.LeftMouseUp, "explorer.exe"))
-        SharedIpc.OnTrayThread(AddressOf item.RightMouseUp)
+        ' the menu lays the item out for the counted text, so the count is drawn
+        Assert.True(item.GetPreferredSize(Size.Empty).Width >= TextRenderer.MeasureText(item.Text, item.Font).Width)
+        AtEntry(item, "click 3")
         Assert.Equal({"Open", "Empty"}, Entries(item))
-        SharedIpc.OnTrayThread(AddressOf item.DropDownItems(1).PerformClick)
+        AtEntry(item.DropDownItems(1), "click 1")
         Assert.Empty(Directory.GetFileSystemEntries(StandInData.Shell & "/Recycle Bin"))
         Assert.Equal("Recycle Bin Items: 0", item.Text)
-        SharedIpc.OnTrayThread(AddressOf item.RightMouseUp)
-        Assert.Equal({"Open"}, Entries(item))
+        ' the list closed with the click and was cleared: a left click opens the bin again
+        Assert.Empty(Entries(item))
+        SharedIpc.OnTrayThread(Sub() strip.Show(0, 0))
+        Assert.Contains("explorer.exe ::{645FF040-5081-101B-9F08-00AA002F954E}", StandardError.During(Sub() AtEntry(item, "click 1"), "explorer.exe"))
         SharedIpc.OnTrayThread(AddressOf strip.Close)
     End Sub
 
@@ -164,18 +193,27 @@ Public Class ItemTests
 
     <Fact>
     Public Sub TasksListsTheWindowsAndActsOnThem()
-        Dim window As Form = Nothing
+        Dim window As Form = Nothing, cover As Form = Nothing
         SharedIpc.OnTrayThread(Sub()
                                    window = New Form With {.Text = "Smx task window"}
                                    window.Show()
+                                   cover = New Form With {.Text = "Smx cover window"}
+                                   cover.Show()
                                End Sub)
         Desktop.XDoTool("sleep 0.5")
+        ' the windows from the top down
+        Dim stacked = Function() New smx.Shell.TaskWindows().Windows.Select(Function(w) w.Text).Where(Function(t) t.StartsWith("Smx ")).ToArray
+        Assert.Equal({"Smx cover window", "Smx task window"}, stacked())
         Dim item = MenuFile.Item("[Tasks]Text=Tasks")
         Assert.Contains("Smx task window", Opened(item))
+        ' a click on the window's entry, which has a submenu, brings the window forward
+        Dim strip = OnShownMenu(item)
+        SharedIpc.OnTrayThread(AddressOf item.ShowDropDown)
         Dim task = Child(item, "Smx task window")
-        SharedIpc.OnTrayThread(AddressOf task.LeftMouseUp)
-        Dim topLevel As IntPtr = New smx.Shell.TaskWindows().Windows.Single(Function(w) w.Text = "Smx task window").Handle
-        Assert.True(Desktop.PumpUntil(Function() GetForegroundWindow() = topLevel OrElse GetForegroundWindow() = window.Handle))
+        AtEntry(task, "click 1")
+        Assert.True(Desktop.PumpUntil(Function() stacked().SequenceEqual({"Smx task window", "Smx cover window"})))
+        SharedIpc.OnTrayThread(AddressOf strip.Close)
+        SharedIpc.OnTrayThread(AddressOf cover.Close)
         Assert.Equal({"Close", "Always on top: False"}, Opened(task))
         SharedIpc.OnTrayThread(AddressOf task.DropDownItems(1).PerformClick)
         Assert.Equal("Always on top: True", Opened(task)(1))
@@ -183,10 +221,6 @@ Public Class ItemTests
         Assert.True(Desktop.PumpUntil(Function() window.IsDisposed))
         Assert.Contains("taskmgr.exe", Printed(AddressOf item.LeftDoubleClick, "taskmgr.exe"))
     End Sub
-
-    <Runtime.InteropServices.DllImport("user32.dll")>
-    Private Shared Function GetForegroundWindow() As IntPtr
-    End Function
 
     <Fact>
     Public Sub UserNameShowsTheUser()
@@ -207,26 +241,33 @@ Public Class ItemTests
         Assert.Equal(lines(1), copied)
     End Sub
 
+    ''' <summary>Opens a Notes item's editor on a shown menu; gives the menu and, in box, the editor's text box.</summary>
+    Private Shared Function OpenNotes(ByRef box As RichTextBox) As ContextMenuStrip
+        Dim item = MenuFile.Item("[Notes]Text=Notes")
+        Dim strip = OnShownMenu(item)
+        SharedIpc.OnTrayThread(Sub()
+                                   item.ShowDropDown()
+                                   Application.DoEvents()
+                               End Sub)
+        Dim host = item.DropDownItems.OfType(Of ToolStripControlHost).Single
+        box = host.Control.Controls.Find("rtbMain", True).OfType(Of RichTextBox).Single
+        Return strip
+    End Function
+
     <Fact>
-    Public Sub NotesKeepTheTextForTheNextOpening()
+    Public Sub NotesKeepTheTypedTextForTheNextOpening()
         Dim notesFile As String = ProgramFolder.Folder & "/user data/notes.rtf"
         If IO.File.Exists(notesFile) Then IO.File.Delete(notesFile)
-        Dim editor = Function() As RichTextBox
-                         Dim item = MenuFile.Item("[Notes]Text=Notes")
-                         Dim strip = OnShownMenu(item)
-                         SharedIpc.OnTrayThread(Sub()
-                                                    item.ShowDropDown()
-                                                    Application.DoEvents()
-                                                End Sub)
-                         Dim host = item.DropDownItems.OfType(Of ToolStripControlHost).Single
-                         Dim box = host.Control.Controls.Find("rtbMain", True).OfType(Of RichTextBox).Single
-                         SharedIpc.OnTrayThread(AddressOf strip.Close)
-                         Return box
-                     End Function
-        Dim first = editor()
-        SharedIpc.OnTrayThread(Sub() first.Text = "Call Anna")
-        Assert.True(IO.File.Exists(notesFile))
-        Assert.Equal("Call Anna", editor().Text.TrimEnd)
+        Dim box As RichTextBox = Nothing
+        Dim strip = OpenNotes(box)
+        Dim at As Point
+        SharedIpc.OnTrayThread(Sub() at = box.PointToScreen(New Point(30, 30)))
+        Desktop.XDoTool("mousemove " & at.X & " " & at.Y & " sleep 0.5 click 1 sleep 0.3 type --delay 50 ""Call Anna""")
+        Assert.True(Desktop.PumpUntil(Function() IO.File.Exists(notesFile) AndAlso box.Text.Contains("Call Anna")))
+        SharedIpc.OnTrayThread(AddressOf strip.Close)
+        strip = OpenNotes(box)
+        Assert.Equal("Call Anna", box.Text.TrimEnd)
+        SharedIpc.OnTrayThread(AddressOf strip.Close)
     End Sub
 
     <Fact>
@@ -272,7 +313,10 @@ Public Class ItemTests
     Public Sub ControlPanelListsTheAppletsAndStartsControl()
         Dim item = MenuFile.Item("[ControlPanel]Text=Control Panel")
         Assert.Equal({"header", "Date and Time", "Display", "Mouse", "Sounds"}, Opened(item))
-        Assert.Contains("Control", Printed(AddressOf item.LeftDoubleClick, "Control"))
+        ' Mono raises no DoubleClick: the item runs its double-click job on the second press
+        Dim strip = OnShownMenu(item)
+        Assert.Contains("Control ", StandardError.During(Sub() AtEntry(item, "click --repeat 2 --delay 100 1"), "Control "))
+        SharedIpc.OnTrayThread(AddressOf strip.Close)
     End Sub
 
     <Fact>
@@ -281,6 +325,8 @@ Public Class ItemTests
         Assert.Equal({"header", "MEDIA-SERVER", "OFFICE-PC"}, Opened(item))
         Dim office = Child(item, "OFFICE-PC")
         Assert.Equal({"Documents", "Printers"}, Opened(office))
+        ' a share, \\OFFICE-PC\Documents, lists its files
+        Assert.Contains("readme.txt", Opened(Child(office, "Documents")))
     End Sub
 
     Private Shared Sub StopMessenger()

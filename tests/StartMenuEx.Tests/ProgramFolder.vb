@@ -70,6 +70,8 @@ Public Module StandInData
         Process.Start("cp", "-r """ & stubs & "/data"" """ & target & """").WaitForExit()
         ' as stubs/run: the phone book to Mono's common application data folder
         Process.Start("cp", "-rn """ & stubs & "/data/common/."" /usr/share/").WaitForExit()
+        ' and the network computers' shares to /COMPUTER/share, where MONO_IOMAP finds \\COMPUTER\share
+        Process.Start("cp", "-rn """ & stubs & "/data/shell/Computers Near Me/."" /").WaitForExit()
         For Each file As String In IO.Directory.GetFiles(target & "/registry", "*.xml", IO.SearchOption.AllDirectories)
             IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("@BIN@", ProgramFolder.Folder))
         Next

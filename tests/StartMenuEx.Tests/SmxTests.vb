@@ -31,20 +31,6 @@ Public Class SmxTests
     End Sub
 
     <Fact>
-    Public Sub HeaderClickTearsTheSubmenuOff()
-        Dim item As New ToolStripMenuItem("Programs")
-        item.DropDownItems.Add(New smx.MenuSystem.StartMenuExHeaderItem())
-        item.DropDownItems.Add("Calculator")
-        item.DropDownItems.Add("Notepad")
-        item.DropDownItems(0).PerformClick()
-        Dim tearOff As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Text = "Programs")
-        Dim moved As ToolStrip = tearOff.Controls.OfType(Of ToolStrip).Single
-        Assert.Equal({"Calculator", "Notepad"}, moved.Items.Cast(Of ToolStripItem).Select(Function(i) i.Text).ToArray)
-        Assert.Equal(1, item.DropDownItems.Count)
-        tearOff.Close()
-    End Sub
-
-    <Fact>
     Public Sub IconToolIndexesAndDrawsAnIcon()
         Dim icoFile As String = Path.Combine(Path.GetTempPath, "smx-test.ico")
         Using bmp As New Bitmap(32, 32)

@@ -6,13 +6,18 @@ Namespace smx.MenuSystem
 Public Class StartMenuExHeaderItem
   Inherits ToolStripMenuItem
 
+  ''' <summary>
+  ''' The submenu is torn off before the base click, which under Mono closes it, and an item
+  ''' that clears its list on closing would leave nothing to tear off.
+  ''' </summary>
   Protected Overrides Sub OnClick(ByVal e As System.EventArgs)
-    MyBase.OnClick(e)
     Dim dropDown As ToolStripDropDown = TryCast(Owner, ToolStripDropDown)
-    If dropDown Is Nothing Then Exit Sub
-    Dim text As String = ""
-    If dropDown.OwnerItem IsNot Nothing Then text = dropDown.OwnerItem.Text
-    Dim tearOff As New TearOffForm(dropDown, text)
+    If dropDown IsNot Nothing Then
+      Dim text As String = ""
+      If dropDown.OwnerItem IsNot Nothing Then text = dropDown.OwnerItem.Text
+      Dim tearOff As New TearOffForm(dropDown, text)
+    End If
+    MyBase.OnClick(e)
   End Sub
 
 End Class

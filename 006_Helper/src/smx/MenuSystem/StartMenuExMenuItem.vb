@@ -96,11 +96,16 @@ Public MustInherit Class StartMenuExMenuItem
   Private objSubMenuIconSize As Shell.Icons.IconSizes = Shell.Icons.IconSizes.Small
   Private mouseButtonDown As Boolean = False
   Private mouseDownLocation As Point
+  Private doubleClickRun As Boolean = False
+  Private mouseUpRaised As Boolean = False
+  ''' <summary>Set once the closing list has been handled, until it opens again.</summary>
+  Private listClosed As Boolean = False
 
   Private _image As System.Drawing.Image = Nothing
 
   Protected Overrides Function CreateDefaultDropDown() As System.Windows.Forms.ToolStripDropDown
-    Return New ScrollableToolStripDropDownMenu
+    ' Mono's ToolStripMenuItem sets the drop-down's owner here, where .NET sets it later.
+    Return New ScrollableToolStripDropDownMenu With {.OwnerItem = Me}
   End Function
 
   Public Sub New()
@@ -136,6 +141,8 @@ Public MustInherit Class StartMenuExMenuItem
   ''' Hands keyboard focus back to the menu that holds this item once its submenu closes.
   ''' </summary>
   Protected Overrides Sub OnDropDownClosed(ByVal e As System.EventArgs)
+    ' Mono calls OnDropDownHide only from HideDropDown, not when the list closes after a click.
+    If Not listClosed Then OnDropDownHide(e)
     If Me.IsOnDropDown Then
       SetFocus(DirectCast(Parent, ToolStripDropDown).Handle)
     End If
@@ -215,6 +222,11 @@ Public MustInherit Class StartMenuExMenuItem
           ShowDropDown()
         End If
         LeftMouseDown()
+        ' Mono never raises DoubleClick: the second press of a double click runs it, once.
+        If e.Clicks = 2 Then
+          doubleClickRun = True
+          LeftDoubleClick()
+        End If
       Case Windows.Forms.MouseButtons.Right
         RightMouseDown()
     End Select
@@ -238,6 +250,7 @@ Public MustInherit Class StartMenuExMenuItem
   End Sub
 
   Private Sub StartMenuItem_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
+    mouseUpRaised = True
     Select Case e.Button
       Case Windows.Forms.MouseButtons.Left
         LeftMouseUp()
@@ -247,7 +260,8 @@ Public MustInherit Class StartMenuExMenuItem
   End Sub
 
   Private Sub StartMenuItem_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.DoubleClick
-    LeftDoubleClick()
+    If Not doubleClickRun Then LeftDoubleClick()
+    doubleClickRun = False
   End Sub
 
   ''' <summary>
@@ -321,12 +335,18 @@ Public MustInherit Class StartMenuExMenuItem
   ''' <summary>When someone hovers over the selected StartMenuItem</summary>
   Protected Overrides Sub OnDropDownShow(ByVal e As EventArgs)
     ' Items are filled before the base lays out and shows the drop-down.
+    listClosed = False
     MenuOpening()
     MyBase.OnDropDownShow(e)
   End Sub
 
   ''' <summary>when everyone moves away from a hovered StartMenuItem</summary>
   Protected Overrides Sub OnDropDownHide(ByVal e As EventArgs)
+    If listClosed Then
+      MyBase.OnDropDownHide(e)
+      Exit Sub
+    End If
+    listClosed = True
     MenuClosing()
     If AutoClearItems Then
       DropDownItems.Clear()
@@ -351,6 +371,7 @@ Public MustInherit Class StartMenuExMenuItem
   End Sub
 
   Protected Overrides Sub OnMouseUp(ByVal e As System.Windows.Forms.MouseEventArgs)
+    mouseUpRaised = False
     If e.Button = Windows.Forms.MouseButtons.Right Then
       ' AutoClose is off only while the base handles the release, so the drop-down is not closed
       ' by it, then restored.
@@ -361,6 +382,8 @@ Public MustInherit Class StartMenuExMenuItem
     Else
       MyBase.OnMouseUp(e)
     End If
+    ' Mono's ToolStripMenuItem raises MouseUp only for an item without a submenu.
+    If Not mouseUpRaised Then StartMenuItem_MouseUp(Me, e)
   End Sub
 
   Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)

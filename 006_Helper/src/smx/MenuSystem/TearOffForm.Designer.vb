@@ -3,7 +3,7 @@ Partial Friend Class TearOffForm
 
   Inherits System.Windows.Forms.Form
 
-  Private dd As New ScrollableToolStripDropDownMenu
+  Private WithEvents dd As New ScrollableToolStripDropDownMenu
 
   End Class
 End Namespace

@@ -50,5 +50,13 @@ Partial Friend Class TearOffForm
 
   End Sub
 
+  ''' <summary>
+  ''' Mono hides a drop-down that has no owner item when one of its entries is clicked, whatever
+  ''' AutoClose says; the torn-off list stays shown while the form is.
+  ''' </summary>
+  Private Sub dd_VisibleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles dd.VisibleChanged
+    If Not dd.Visible AndAlso Me.Visible Then dd.Visible = True
+  End Sub
+
   End Class
 End Namespace
