@@ -21,12 +21,14 @@ static char *unix_path(const char *p) {
     while (*part == '/') part++;
     while (*part) {
         if ((end = strchr(part, '/'))) *end = 0;
-        dir = part == s ? strdup(".") : strndup(s, part - s);
-        if (stat(s, &st) && (d = opendir(dir))) {
-            while ((e = readdir(d))) if (!strcasecmp(e->d_name, part)) { memcpy(part, e->d_name, strlen(part)); break; }
-            closedir(d);
+        if (stat(s, &st)) {
+            dir = part == s ? strdup(".") : strndup(s, part - s);
+            if ((d = opendir(dir))) {
+                while ((e = readdir(d))) if (!strcasecmp(e->d_name, part)) { memcpy(part, e->d_name, strlen(part)); break; }
+                closedir(d);
+            }
+            free(dir);
         }
-        free(dir);
         if (!end) break;
         *end = '/';
         part = end + 1;

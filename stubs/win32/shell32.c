@@ -65,10 +65,11 @@ int SHRunDialog(int owner, int u1, int u2, const char *title, const char *prompt
 static int blank_icon(void) {
     static int icon;
     struct { unsigned int version; void *callback; int no_thread, no_codecs; } input = { 1, NULL, 0, 0 };
-    unsigned long token; void *bmp = NULL, *copy;
-    void *gdip = icon ? NULL : dlopen("libgdiplus.so.0", RTLD_NOW);
-    int (*startup)(unsigned long *, void *, void *) = gdip ? dlsym(gdip, "GdiplusStartup") : NULL;
-    int (*create)(int, int, int, int, void *, void **) = gdip ? dlsym(gdip, "GdipCreateBitmapFromScan0") : NULL;
+    unsigned long token; void *bmp = NULL, *copy, *gdip;
+    int (*startup)(unsigned long *, void *, void *), (*create)(int, int, int, int, void *, void **);
+    if (icon || !(gdip = dlopen("libgdiplus.so.0", RTLD_NOW))) return icon;
+    startup = dlsym(gdip, "GdiplusStartup");
+    create = dlsym(gdip, "GdipCreateBitmapFromScan0");
     if (startup && create && !startup(&token, &input, NULL) && !create(32, 32, 0, 0x26200A, NULL, &bmp)) {
         copy = mmap(NULL, malloc_usable_size(bmp), PROT_READ | PROT_WRITE, MAP_PRIVATE | MAP_ANONYMOUS | MAP_32BIT, -1, 0);
         if (copy != MAP_FAILED) { memcpy(copy, bmp, malloc_usable_size(bmp)); icon = (int)(long)copy; }
