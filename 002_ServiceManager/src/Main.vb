@@ -126,7 +126,7 @@ Public Class Main
                 For Each item As ListViewItem In items
                     path = getpath(item.SubItems(3).Text)
                     If File.Exists(path) Then
-                        If FileVersionInfo.GetVersionInfo(path).CompanyName.ToLower.Contains("microsoft") Then
+                        If If(FileVersionInfo.GetVersionInfo(path).CompanyName, "").ToLower.Contains("microsoft") Then
                             ServiceList.Items.Add(item)
                         End If
                     End If
@@ -136,7 +136,7 @@ Public Class Main
                 For Each item As ListViewItem In items
                     path = getpath(item.SubItems(3).Text)
                     If File.Exists(path) Then
-                        If FileVersionInfo.GetVersionInfo(path).CompanyName.ToLower.Contains("microsoft") = False Then
+                        If If(FileVersionInfo.GetVersionInfo(path).CompanyName, "").ToLower.Contains("microsoft") = False Then
                             ServiceList.Items.Add(item)
                         End If
                     End If
@@ -196,10 +196,14 @@ Public Class Main
             ProgressBar.Value = 0
             ProgressBar.Step = 100 \ ServiceList.SelectedItems.Count
             For Each item As ListViewItem In ServiceList.SelectedItems
-                If services(item.SubItems(5).Text).CanStop Then
-                    services(item.SubItems(5).Text).Stop()
-                    Thread.Sleep(500)
-                End If
+                ' As in Butrun_Click, a service that refuses to stop is skipped and the bar still advances.
+                Try
+                    If services(item.SubItems(5).Text).CanStop Then
+                        services(item.SubItems(5).Text).Stop()
+                        Thread.Sleep(500)
+                    End If
+                Catch
+                End Try
                 ProgressBar.PerformStep()
             Next
             Refresh()
@@ -250,8 +254,9 @@ Public Class Main
     Private Sub Butedit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Butedit.Click
         If ServiceList.SelectedItems.Count > 0 Then
             ' Only the first selected service is changed, and the list keeps showing the old path
-            ' until the next refresh.
-            Registry.SetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Services\" & ServiceList.SelectedItems(0).SubItems(5).Text, "ImagePath", PathBox.Text)
+            ' until the next refresh. ImagePath is an expandable string, so %SystemRoot% and the
+            ' like still expand.
+            Registry.SetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Services\" & ServiceList.SelectedItems(0).SubItems(5).Text, "ImagePath", PathBox.Text, RegistryValueKind.ExpandString)
         End If
     End Sub
 
@@ -277,9 +282,10 @@ Public Class Main
     End Sub
 
     Sub loadlanguage()
-        Dim r As StreamReader = File.OpenText(My.Application.Info.DirectoryPath & "\Language\" & language & ".txt")
+        Using r As StreamReader = File.OpenText(My.Application.Info.DirectoryPath & "\Language\" & language & ".txt")
         ' Skips lines until the section header, matched case-insensitively. If the header is
-        ' missing, ReadLine returns Nothing and ToUpper throws, which main_Load catches and shows.
+        ' missing, ReadLine returns Nothing and ToUpper throws, which main_Load catches and shows;
+        ' Using closes the file either way.
         Do
         Loop Until r.ReadLine.ToUpper = "[SERVICE MANAGER]"
         r.ReadLine()
@@ -307,7 +313,7 @@ Public Class Main
         For number = 0 To opt.Length - 1
             opt(number) = r.ReadLine.Replace("{ENTER}", NewLine)
         Next
-        r.Close()
+        End Using
         Dim generalword() As String = loadgeneralword()
         ServiceList.Columns(0).Text = generalword(0)
         ServiceList.Columns(3).Text = generalword(18)

@@ -8,6 +8,8 @@ Public Module ServiceHelper
     Public NewLine As String = vbCrLf
     Public Declare Function ExtractIconEx Lib "shell32.dll" Alias "ExtractIconEx" (ByVal lpszFile As String, ByVal nIconIndex As Integer, ByRef phiconLarge As Integer, ByRef phiconSmall As Integer, ByVal nicons As Integer) As Integer
     Public Declare Function DeleteService Lib "advapi32.dll" (ByVal hService As Integer) As Integer
+    Public Declare Function CloseServiceHandle Lib "advapi32.dll" (ByVal hSCObject As Integer) As Integer
+    Public Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Integer
     Public Declare Function OpenService Lib "advapi32.dll" Alias "OpenServiceA" (ByVal hSCManager As Integer, ByVal lpServiceName As String, ByVal dwDesiredAccess As Integer) As Integer
     ' The names may be Nothing: plain in-parameters (LPStr), as Mono's default VBByRefStr throws for Nothing.
     Public Declare Function OpenSCManager Lib "advapi32.dll" Alias "OpenSCManagerA" (<MarshalAs(UnmanagedType.LPStr)> ByVal lpMachineName As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpDatabaseName As String, ByVal dwDesiredAccess As Integer) As Integer
@@ -29,7 +31,7 @@ Public Module ServiceHelper
 
     Public Function loadgeneralword() As String()
         Dim generalword As New List(Of String), k As Integer
-        Dim sr As StreamReader = File.OpenText(My.Application.Info.DirectoryPath & "\Language\" & language & ".txt")
+        Using sr As StreamReader = File.OpenText(My.Application.Info.DirectoryPath & "\Language\" & language & ".txt")
         ' The file must contain a "[GENERAL]" line, matched in any letter case. This loop has no
         ' other exit and skips every line up to and including it.
         Do
@@ -46,7 +48,7 @@ Public Module ServiceHelper
             generalword.Add(ans.Substring(3))
             k += 1
         Loop Until ans = "END"
-        sr.Close()
+        End Using
         Return generalword.ToArray()
     End Function
 #End Region
@@ -63,13 +65,16 @@ Public Module ServiceHelper
             index = 0
         End If
 
-        Dim hindex As Integer = index, hicon As Integer
-        ExtractIconEx(filepath, hindex, hicon, 0, 1)
+        Dim hindex As Integer = index, hicon As Integer, hsmall As Integer
+        ExtractIconEx(filepath, hindex, hicon, hsmall, 1)
+        DestroyIcon(New IntPtr(hsmall))
         ' Zero means no icon was extracted. The shared default icon is returned instead, so dficon
         ' must be set before this is called.
         If hicon > 0 Then
+            ' Icon.FromHandle does not own the handle, so the icon is copied and the handle freed.
             Dim ip As New IntPtr(hicon)
-            Return Icon.FromHandle(ip)
+            geticon = CType(Icon.FromHandle(ip).Clone, Icon)
+            DestroyIcon(ip)
         Else
             Return dficon
         End If
@@ -179,8 +184,8 @@ Public Module ServiceHelper
     Const SC_MANAGER_ALL_ACCESS = &HF003F
 
     ''' <summary>
-    ''' Every failed step returns silently. The registry key is removed only after DeleteService
-    ''' reports success, and removing it needs write access to HKLM.
+    ''' Every failed step returns silently, and the handles opened are closed. The registry key is
+    ''' removed only after DeleteService reports success, and removing it needs write access to HKLM.
     ''' </summary>
     Public Sub delservice(ByVal name As String)
         ' Nothing for both names opens the active service database on the local machine.
@@ -198,7 +203,9 @@ Public Module ServiceHelper
                     Dim reg As RegistryKey = Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Services", True)
                     reg.DeleteSubKeyTree(name)
                 End If
+                CloseServiceHandle(service)
             End If
+            CloseServiceHandle(sc)
         End If
     End Sub
 

@@ -58,32 +58,36 @@ int SHRunDialog(int owner, int u1, int u2, const char *title, const char *prompt
     return 0;
 }
 
-/* One blank icon for every file that exists. The caller keeps the handle in a 32-bit Integer:
- * under Mono, Icon.FromHandle hands it to libgdiplus's GdipCreateBitmapFromHICON, which clones
- * the GpBitmap it points to, so a copy of a blank 32x32 GpBitmap in memory mapped below 2 GB
- * (MAP_32BIT) is a handle that fits. */
+/* A blank icon for every file that exists, a new handle each time. The caller keeps the handle in
+ * a 32-bit Integer: under Mono, Icon.FromHandle hands it to libgdiplus's
+ * GdipCreateBitmapFromHICON, which clones the GpBitmap it points to, so a copy of a blank 32x32
+ * GpBitmap in memory mapped below 2 GB (MAP_32BIT) is a handle that fits. The page before the
+ * copy holds the mapping's length, for user32's DestroyIcon. */
 static int blank_icon(void) {
-    static int icon;
+    static void *bmp;
     struct { unsigned int version; void *callback; int no_thread, no_codecs; } input = { 1, NULL, 0, 0 };
-    unsigned long token; void *bmp = NULL, *copy, *gdip;
+    unsigned long token; void *gdip; char *copy; size_t size;
     int (*startup)(unsigned long *, void *, void *), (*create)(int, int, int, int, void *, void **);
-    if (icon || !(gdip = dlopen("libgdiplus.so.0", RTLD_NOW))) return icon;
-    startup = dlsym(gdip, "GdiplusStartup");
-    create = dlsym(gdip, "GdipCreateBitmapFromScan0");
-    if (startup && create && !startup(&token, &input, NULL) && !create(32, 32, 0, 0x26200A, NULL, &bmp)) {
-        copy = mmap(NULL, malloc_usable_size(bmp), PROT_READ | PROT_WRITE, MAP_PRIVATE | MAP_ANONYMOUS | MAP_32BIT, -1, 0);
-        if (copy != MAP_FAILED) { memcpy(copy, bmp, malloc_usable_size(bmp)); icon = (int)(long)copy; }
+    if (!bmp && (gdip = dlopen("libgdiplus.so.0", RTLD_NOW))) {
+        startup = dlsym(gdip, "GdiplusStartup");
+        create = dlsym(gdip, "GdipCreateBitmapFromScan0");
+        if (!startup || !create || startup(&token, &input, NULL) || create(32, 32, 0, 0x26200A, NULL, &bmp)) bmp = NULL;
     }
-    return icon;
+    if (!bmp) return 0;
+    size = 4096 + malloc_usable_size(bmp);
+    copy = mmap(NULL, size, PROT_READ | PROT_WRITE, MAP_PRIVATE | MAP_ANONYMOUS | MAP_32BIT, -1, 0);
+    if (copy == MAP_FAILED) return 0;
+    *(size_t *)copy = size;
+    memcpy(copy + 4096, bmp, size - 4096);
+    return (int)(long)(copy + 4096);
 }
 int ExtractIconEx(const char *file, int index, int *large, int *small, int n) {
-    char path[4096]; struct stat st; int icon;
+    char path[4096]; struct stat st;
     (void)index;
     snprintf(path, sizeof path, "%s", file ? file : "");
     for (char *c = path; *c; c++) if (*c == '\\') *c = '/';
-    if (n < 1 || stat(path, &st) || !(icon = blank_icon())) return 0;
-    if (large) *large = icon;
-    if (small) *small = icon;
+    if (n < 1 || stat(path, &st) || (large && !(*large = blank_icon()))) return 0;
+    if (small) *small = blank_icon();
     return 1;
 }
 int ExtractIconExA(const char *file, int index, int *large, int *small, int n) { return ExtractIconEx(file, index, large, small, n); }

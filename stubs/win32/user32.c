@@ -2,6 +2,7 @@
  * low-level mouse hook and messages, answered on the X11 display. */
 #include "x11.h"
 #include <unistd.h>
+#include <sys/mman.h>
 #include <sys/syscall.h>
 #include <X11/keysym.h>
 
@@ -333,6 +334,8 @@ int IsZoomed(unsigned long w) { Display *d = dpy(); return d && w && has_state(d
 int OpenIcon(unsigned long w) { Display *d = dpy(); if (!d || !w) return 0; XMapRaised(d, w); XFlush(d); return 1; }
 int ShowWindow(long a, long b) { (void)a; (void)b; return 1; }
 int DestroyWindow(unsigned long w) { (void)w; return 0; }
+/* The icons of shell32's ExtractIconEx: the page before each holds its mapping's length. */
+int DestroyIcon(long icon) { return icon ? !munmap((char *)icon - 4096, *(size_t *)((char *)icon - 4096)) : 0; }
 
 int SetWindowPos(unsigned long w, long after, int x, int y, int cx, int cy, int flags) {
     (void)x; (void)y; (void)cx; (void)cy; (void)flags;

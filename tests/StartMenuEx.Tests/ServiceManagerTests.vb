@@ -47,6 +47,31 @@ Public Class ServiceManagerTests
     End Sub
 
     <Fact>
+    Public Sub UnreadableStartAndVersionlessFileAndEditedPath()
+        Dim registryPath As String = ServicesKey & "remoteregistry", eventLog As String = ServicesKey & "eventlog"
+        Microsoft.Win32.Registry.SetValue(registryPath, "Start", 7)
+        Microsoft.Win32.Registry.SetValue(eventLog, "ImagePath", ProgramFolder.Folder & "/taskbar")
+        Try
+            Dim form = Shown(Of ServiceManager.Main)()
+            ' a start value past the list gives a row of its own, the service name still last
+            Assert.Equal({form.startup(5), "remoteregistry"}, {2, 5}.Select(Function(c) Row(form, "Remote Registry").SubItems(c).Text))
+            ' a program file without a version resource has no company: not Microsoft's
+            Assert.DoesNotContain(Group(form, "microsoft"), Function(i) i.Text = "Event Log")
+            Assert.Contains(Group(form, "other"), Function(i) i.Text = "Event Log")
+            SelectService(form, "Event Log")
+            Part(form, "PathBox").Text = "%SystemRoot%\system32\services.exe"
+            Part(form, "Butedit").PerformClick()
+            Using key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Services\eventlog")
+                Assert.Equal(Microsoft.Win32.RegistryValueKind.ExpandString, key.GetValueKind("ImagePath"))
+            End Using
+            form.Close()
+        Finally
+            Microsoft.Win32.Registry.SetValue(registryPath, "Start", 2)
+            Microsoft.Win32.Registry.SetValue(eventLog, "ImagePath", "C:\WINDOWS\system32\services.exe")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub StartStopAndStartTypeButtons()
         Dim form = Shown(Of ServiceManager.Main)()
         SelectService(form, "Acronis Scheduler2 Service")
