@@ -5,25 +5,30 @@ Imports System.Threading
 ''' clearing from the tray, and settings kept under HKCU\Software\VELDEDEX\RegToy.
 ''' </summary>
 Public Class Main
+    ''' <summary>
+    ''' The 64-bit figures of GlobalMemoryStatusEx, the same in 32-bit and 64-bit processes and
+    ''' above 4 GB; dwLength must hold the structure's size, 64 bytes.
+    ''' </summary>
     Structure MEMORYSTATUS
         Public dwLength As Integer
         Public dwMemoryLoad As Integer
-        Public dwTotalPhys As Integer
-        Public dwAvailPhys As Integer
-        Public dwTotalPageFile As Integer
-        Public dwAvailPageFile As Integer
-        Public dwTotalVirtual As Integer
-        Public dwAvailVirtual As Integer
+        Public dwTotalPhys As Long
+        Public dwAvailPhys As Long
+        Public dwTotalPageFile As Long
+        Public dwAvailPageFile As Long
+        Public dwTotalVirtual As Long
+        Public dwAvailVirtual As Long
+        Public dwAvailExtendedVirtual As Long
     End Structure
     Dim t As Integer = 0
     Dim p(359) As Integer
     Dim start As Integer = 359
-    Dim total, free, used, totalpf, freepf As Integer
+    Dim total, free, used, totalpf, freepf As Long
     Dim dv As Decimal
     Dim font1 As Font = New Font("Tahoma", 7)
     Dim xd As String = vbNewLine
 
-    Dim mem As New MEMORYSTATUS
+    Dim mem As New MEMORYSTATUS With {.dwLength = 64}
     Dim thread As Threading.Thread
     ''' <summary>
     ''' Callers pick these by index 0–5, and loadlanguage overwrites them in the same order. {0} is
@@ -32,7 +37,7 @@ Public Class Main
     Dim str() As String = {"Đang kiểm tra % CPU", "CPU đang bận", "Đang xóa RAM {0} %", "Xong rồi", "Bộ nhớ ở dưới mức {0} MB", "Chương trình sẽ kiểm tra lại RAM và CPU sau 60 giây nữa"}
     <Runtime.InteropServices.DllImport("kernel32.dll", CharSet:=Runtime.InteropServices.CharSet.Auto, SetLastError:=True)> Private Shared Function SetProcessWorkingSetSize(ByVal ByValprocHandle As IntPtr, ByVal min As Integer, ByVal max As Integer) As Integer
     End Function
-    Declare Sub GlobalMemoryStatus Lib "kernel32.dll" Alias "GlobalMemoryStatus" (ByRef lpBuffer As MEMORYSTATUS)
+    Declare Sub GlobalMemoryStatus Lib "kernel32.dll" Alias "GlobalMemoryStatusEx" (ByRef lpBuffer As MEMORYSTATUS)
     Private Sub Main_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         If thread IsNot Nothing Then
             thread.Abort()
@@ -107,12 +112,13 @@ Public Class Main
         End If
     End Sub
     Sub draw1()
-        Dim gr As Graphics = Graphics.FromImage(PB.Image)
+        Using gr As Graphics = Graphics.FromImage(PB.Image)
         gr.Clear(Color.Black)
         gr.DrawString(CInt(total / 1024 / 1024) & " MB", font1, Brushes.LimeGreen, 2, 5)
         gr.DrawString(CInt(total / 1024 / 1024 / 2) & " MB", font1, Brushes.LimeGreen, 2, 60)
         gr.DrawString("0 B", font1, Brushes.LimeGreen, 2, 115)
         gr.DrawRectangle(Pens.LimeGreen, 50, 5, 360, 120)
+        End Using
     End Sub
     Private Sub Tm_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Tm.Tick
         GlobalMemoryStatus(mem)
@@ -120,7 +126,7 @@ Public Class Main
         refreshlb()
     End Sub
     Sub draw()
-        Dim gr As Graphics = Graphics.FromImage(PB.Image)
+        Using gr As Graphics = Graphics.FromImage(PB.Image)
         gr.FillRectangle(Brushes.Black, 51, 6, 359, 119)
         ' Vertical grid lines move left by t pixels each tick and wrap at the 20-pixel spacing, so
         ' the grid scrolls with the line.
@@ -143,6 +149,7 @@ Public Class Main
         For j = start To 358
             gr.DrawLine(Pens.Yellow, j + 50, p(j), j + 51, p(j + 1))
         Next
+        End Using
         PB.Refresh()
         t = t + 1
         If t = 20 Then t = 0
@@ -172,7 +179,7 @@ Public Class Main
     Sub detect()
         Dim reg = Microsoft.Win32.Registry.CurrentUser
         Dim check As String
-        Dim k = reg.CreateSubKey("Software\VELDEDEX\RegToy")
+        Using k = reg.CreateSubKey("Software\VELDEDEX\RegToy")
         check = k.GetValue("MonitorCPUUsage", Nothing)
         ' Booleans are stored as the strings "True" and "False". An absent value writes the
         ' default and applies it to the control.
@@ -220,16 +227,18 @@ Public Class Main
         Else
             TBar.Value = d
         End If
+        End Using
     End Sub
     Sub save()
         Dim reg = Microsoft.Win32.Registry.CurrentUser
-        Dim k = reg.CreateSubKey("Software\VELDEDEX\RegToy")
+        Using k = reg.CreateSubKey("Software\VELDEDEX\RegToy")
         k.SetValue("MonitorCPUUsage", CBcpu.Checked)
         k.SetValue("CPUUsageUnder", NUDcpu.Value, Microsoft.Win32.RegistryValueKind.DWord)
         k.SetValue("AutoClear", CBauto.Checked)
         k.SetValue("AutoClearAt", NUDauto.Value, Microsoft.Win32.RegistryValueKind.DWord)
         k.SetValue("Clear", TBar.Value, Microsoft.Win32.RegistryValueKind.DWord)
         k.SetValue("Interval", NUDinterval.Value, Microsoft.Win32.RegistryValueKind.DWord)
+        End Using
     End Sub
     Private Sub Butclear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Butclear.Click, TSclear.Click
         detect()
@@ -273,12 +282,18 @@ Public Class Main
             Return True
         End If
     End Function
+    ''' <summary>
+    ''' Runs a change of the form's controls or timer on the form's thread, for the clearing threads.
+    ''' </summary>
+    Sub ui(ByVal change As MethodInvoker)
+        If InvokeRequired Then Invoke(change) Else change()
+    End Sub
     Sub startclearcheck()
-        TSlb.Text = str(0)
+        ui(Sub() TSlb.Text = str(0))
         If busy() = False Then
             clear(TBar.Value)
         Else
-            TSlb.Text = str(1)
+            ui(Sub() TSlb.Text = str(1))
         End If
     End Sub
     Sub startclearnotcheck()
@@ -286,7 +301,7 @@ Public Class Main
     End Sub
     Sub startclearautocheck()
         If busy() = False Then
-            Tmauto.Interval = NUDinterval.Value * 1000 * 60
+            ui(Sub() Tmauto.Interval = NUDinterval.Value * 1000 * 60)
             Try
                 clearauto(TBar.Value)
             Catch ex As Exception
@@ -296,11 +311,11 @@ Public Class Main
             NI.ShowBalloonTip(2000, str(1), str(5), ToolTipIcon.Info)
             ' While the processor is busy, retries after 60 s. Tmauto_Tick restores the configured
             ' interval on the next pass.
-            Tmauto.Interval = 60000
+            ui(Sub() Tmauto.Interval = 60000)
         End If
     End Sub
     Sub startclearautonotcheck()
-        Tmauto.Interval = NUDinterval.Value * 1000 * 60
+        ui(Sub() Tmauto.Interval = NUDinterval.Value * 1000 * 60)
         clearauto(TBar.Value)
     End Sub
     Sub clear(ByVal rate As Integer)
@@ -320,8 +335,10 @@ Public Class Main
                 ' c holds the last percent reported, so the label and bar advance once per
                 ' percent. The bar steps by 1 toward its range of 100.
                 If j - c = 1 Then
-                    TSlb.Text = str(2).Replace("{0}", j)
-                    TSpb.PerformStep()
+                    ui(Sub()
+                           TSlb.Text = str(2).Replace("{0}", j)
+                           TSpb.PerformStep()
+                       End Sub)
                     c = c + 1
                 End If
                 ' Stops as soon as free memory falls below the target, even if fewer blocks were
@@ -329,8 +346,10 @@ Public Class Main
                 If My.Computer.Info.AvailablePhysicalMemory < k Then Exit For
             Next
             GC.Collect()
-            TSlb.Text = str(3)
-            TSpb.Value = 100
+            ui(Sub()
+                   TSlb.Text = str(3)
+                   TSpb.Value = 100
+               End Sub)
             OptMem()
         Catch ex As Exception
             MessageBox.Show(ex.Message)

@@ -125,12 +125,13 @@ int WritePrivateProfileStringA(const char *section, const char *key, const char 
 }
 int WritePrivateProfileString(const char *s, const char *k, const char *v, const char *f) { return WritePrivateProfileStringA(s, k, v, f); }
 
-typedef struct { int dwLength, dwMemoryLoad, dwTotalPhys, dwAvailPhys, dwTotalPageFile, dwAvailPageFile, dwTotalVirtual, dwAvailVirtual; } MEMORYSTATUS;
-static int clamp(long long kb) { long long b = kb * 1024; return b > 0x7FFFFFFF ? 0x7FFFFFFF : (int)b; }
+typedef struct { int dwLength, dwMemoryLoad; long long ullTotalPhys, ullAvailPhys, ullTotalPageFile, ullAvailPageFile, ullTotalVirtual, ullAvailVirtual, ullAvailExtendedVirtual; } MEMORYSTATUSEX;
 
-void GlobalMemoryStatus(MEMORYSTATUS *m) {
+int GlobalMemoryStatusEx(MEMORYSTATUSEX *m) {
     long long total = 0, avail = 0, swap = 0, swapfree = 0, v; char name[64];
-    FILE *f = fopen("/proc/meminfo", "r");
+    FILE *f;
+    if (m->dwLength != sizeof *m) return 0;
+    f = fopen("/proc/meminfo", "r");
     while (f && fscanf(f, "%63s %lld kB\n", name, &v) == 2) {
         if (!strcmp(name, "MemTotal:")) total = v;
         else if (!strcmp(name, "MemAvailable:")) avail = v;
@@ -138,12 +139,13 @@ void GlobalMemoryStatus(MEMORYSTATUS *m) {
         else if (!strcmp(name, "SwapFree:")) swapfree = v;
     }
     if (f) fclose(f);
-    m->dwLength = sizeof *m;
     m->dwMemoryLoad = total ? (int)(100 - avail * 100 / total) : 0;
-    m->dwTotalPhys = clamp(total); m->dwAvailPhys = clamp(avail);
+    m->ullTotalPhys = total * 1024; m->ullAvailPhys = avail * 1024;
     /* Windows reports the commit limit as the page file: physical memory and page file together. */
-    m->dwTotalPageFile = clamp(total + swap); m->dwAvailPageFile = clamp(avail + swapfree);
-    m->dwTotalVirtual = clamp(total + swap); m->dwAvailVirtual = clamp(avail + swapfree);
+    m->ullTotalPageFile = (total + swap) * 1024; m->ullAvailPageFile = (avail + swapfree) * 1024;
+    m->ullTotalVirtual = (total + swap) * 1024; m->ullAvailVirtual = (avail + swapfree) * 1024;
+    m->ullAvailExtendedVirtual = 0;
+    return 1;
 }
 
 /* Nothing is trimmed here: the request is printed. */

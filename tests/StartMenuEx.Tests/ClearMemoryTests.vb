@@ -13,11 +13,9 @@ Public Class ClearMemoryTests
     <Fact>
     Public Sub LabelsShowTheMemoryFigures()
         Dim form = Shown(Of ClearMemory.Main)()
-        ' GlobalMemoryStatus has 32-bit fields: the stand-in clamps each to 2^31-1 bytes.
-        Dim total As Long = Math.Min(MemInfoKB("MemTotal") * 1024, Integer.MaxValue)
-        Dim pageFile As Long = Math.Min((MemInfoKB("MemTotal") + MemInfoKB("SwapTotal")) * 1024, Integer.MaxValue)
-        Assert.Equal(total / 1024 & " KB", Part(form, "Lbram2").Text)
-        Assert.Equal(pageFile / 1024 & " KB", Part(form, "Lbpf2").Text)
+        ' whole, above 2 GB too
+        Assert.Equal(MemInfoKB("MemTotal") & " KB", Part(form, "Lbram2").Text)
+        Assert.Equal(MemInfoKB("MemTotal") + MemInfoKB("SwapTotal") & " KB", Part(form, "Lbpf2").Text)
         Assert.EndsWith("%)", Part(form, "Lbram1").Text)
         form.Close()
     End Sub
