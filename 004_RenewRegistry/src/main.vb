@@ -16,6 +16,8 @@ Public Class main
                                   ByRef phkResult As Integer) _
                                   As Integer
 
+    Public Declare Function RegCloseKey Lib "advapi32.dll" (ByVal hKey As Integer) As Integer
+
 #Region "SetProcesWorkingSetSize"
     ''' <summary>Dùng để thay đổi thông số dùng RAM của chương trình</summary>
     <DllImport("kernel32.dll", CharSet:=CharSet.Auto, SetLastError:=True)> Private Shared Function SetProcessWorkingSetSize(ByVal procHandle As IntPtr, ByVal min As Int32, ByVal max As Int32) As Boolean : End Function
@@ -114,7 +116,7 @@ Public Class main
 
     Public Sub loadlanguage()
 
-        Dim r As StreamReader = File.OpenText(My.Application.Info.DirectoryPath & "\Language\" & language & ".txt")
+        Using r As StreamReader = File.OpenText(My.Application.Info.DirectoryPath & "\Language\" & language & ".txt")
         ' The language file must contain this header. The line right after it is skipped.
         Do
         Loop Until r.ReadLine().ToUpper = "[RENEW REGISTRY]"
@@ -134,12 +136,12 @@ Public Class main
         Dim s As String() = loadgeneralword()
         LV.Columns(0).Text = s(0)
         LV.Columns(1).Text = s(18)
-        r.Close()
+        End Using
     End Sub
 
     Public Function loadgeneralword() As String()
         Dim li As New List(Of String)
-        Dim r As StreamReader = File.OpenText(My.Application.Info.DirectoryPath & "\Language\" & language & ".txt")
+        Using r As StreamReader = File.OpenText(My.Application.Info.DirectoryPath & "\Language\" & language & ".txt")
         Do
         Loop Until r.ReadLine().ToUpper = "[GENERAL]"
         r.ReadLine()
@@ -150,7 +152,7 @@ Public Class main
             ' at least 19 entries are needed for s(18).
             li.Add(line.Substring(3))
         Loop Until line = "END"
-        r.Close()
+        End Using
         Return li.ToArray
     End Function
 
@@ -242,15 +244,28 @@ Public Class main
         End If
     End Sub
 
+    ''' <summary>
+    ''' Runs a change of the form or its controls on the form's thread, for startbuild's thread.
+    ''' </summary>
+    Sub ui(ByVal change As MethodInvoker)
+        If InvokeRequired Then Invoke(change) Else change()
+    End Sub
+
     Public Sub startbuild()
+        ' The form and its controls are changed on the form's thread; only the files and reg save
+        ' are handled on this one, over the items checked when it starts.
+        Dim checkedItems As ListViewItem() = Nothing
+        ui(Sub()
         TopMost = True
         ControlBox = False
         PB.Value = 0
         ' PB.Maximum is 1000 and this is integer division, so with 3 items the step is 333 and the
         ' bar ends at 999.
         PB.Step = 1000 \ LV.CheckedItems.Count
+        checkedItems = LV.CheckedItems.Cast(Of ListViewItem).ToArray
+        End Sub)
         Dim TKS As String
-        For Each item As ListViewItem In LV.CheckedItems
+        For Each item As ListViewItem In checkedItems
             TKS = item.SubItems(1).Text & ".tmp"
             ' The saved copy must not meet an old file of the same name. reg save runs hidden and
             ' would stop to ask before overwriting.
@@ -264,8 +279,9 @@ Public Class main
                 IO.File.Delete(item.SubItems(1).Text & ".bak")
             End If
 
-            SLb.Text = str(1).Replace("{0}", item.SubItems(1).Text)
+            ui(Sub() SLb.Text = str(1).Replace("{0}", item.SubItems(1).Text))
             Shell("reg save """ & getkeyname(item.Text).Replace("""", "") & """ """ & TKS & """", AppWinStyle.Hide, True)
+            ui(Sub()
             If IO.File.Exists(TKS) Then
                 Dim len As Integer = My.Computer.FileSystem.GetFileInfo(TKS).Length
                 item.SubItems(3).Text = len / 1024
@@ -283,8 +299,10 @@ Public Class main
             ' never replaces them. They also drop out of the total below.
             If CDbl(item.SubItems(3).Text) >= CDbl(item.SubItems(2).Text) Then item.Checked = False
             PB.PerformStep()
+            End Sub)
         Next
 
+        ui(Sub()
         Dim giam As Integer
 
         For Each i As ListViewItem In LV.CheckedItems
@@ -295,23 +313,31 @@ Public Class main
         SLb.Text = str(2).Replace("{0}", giam)
         TopMost = False
         ControlBox = True
+        End Sub)
     End Sub
 
     Private Sub Butok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Butok.Click
         If LV.CheckedItems.Count = 0 Then Exit Sub
         PB.Value = 0
         PB.Step = 1000 \ LV.CheckedItems.Count
-        Dim i As Integer
+        Dim i As Integer, failure As Integer
         For Each li As ListViewItem In LV.CheckedItems
             i = OpenRegistryKey(li.Text)
             If i > 0 Then
                 ' With no subkey, the whole hive behind the opened key is replaced. The .tmp copy
                 ' takes its place at the next restart, and the current file is kept under the .bak
-                ' name.
-                RegReplaceKey(i, vbNullString, li.SubItems(1).Text & ".tmp", li.SubItems(1).Text & ".bak")
+                ' name. A hive that fails, such as one with no .tmp copy built, keeps its error code.
+                Dim result As Integer = RegReplaceKey(i, vbNullString, li.SubItems(1).Text & ".tmp", li.SubItems(1).Text & ".bak")
+                If result <> 0 Then failure = result
+                RegCloseKey(i)
             End If
             PB.PerformStep()
         Next
+        ' A failure is told instead of the restart that would change nothing.
+        If failure <> 0 Then
+            MessageBox.Show(New System.ComponentModel.Win32Exception(failure).Message, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
         MessageBox.Show(str(3), "", MessageBoxButtons.OK, MessageBoxIcon.Information)
         SLb.Text = str(3)
     End Sub

@@ -41,6 +41,7 @@ int DeleteService(int service) {
 int CloseServiceHandle(int handle) { return handle == 0x5C || (handle >= 0x100 && handle < 0x100 + service_count); }
 
 int RegOpenKeyA(int key, const char *sub, int *result) { (void)key; (void)sub; *result = 0x200; return 0; }
+int RegCloseKey(int key) { return key == 0x200 ? 0 : 6; }
 int RegReplaceKeyA(int key, const char *sub, const char *newfile, const char *oldfile) {
     fprintf(stderr, "RegReplaceKey %d %s: %s replaces it, old kept as %s\n", key, sub ? sub : "", newfile ? newfile : "", oldfile ? oldfile : "");
     return 0;
