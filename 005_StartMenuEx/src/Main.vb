@@ -218,7 +218,7 @@ Public Class Main
         Dim dir As New System.IO.DirectoryInfo(System.Windows.Forms.Application.StartupPath & "\user data\menus")
         Dim files() As System.IO.FileInfo = dir.GetFiles
         For Each FILE In files
-            Dim Name As String = FILE.Name.Replace(FILE.Extension, vbNullString)
+            Dim Name As String = System.IO.Path.GetFileNameWithoutExtension(FILE.Name)
             Dim mnuItem As New System.Windows.Forms.ToolStripMenuItem(Name)
             mnuItem.DisplayStyle = ToolStripItemDisplayStyle.Text
             ' The active menu is marked blue because the image margin, and so the check mark, is
@@ -266,6 +266,7 @@ Public Class Main
     Private Shared Sub mnuThemes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuThemes.Click
         ThemePreview = New frmThemePreview
         ThemePreview.ShowDialog()
+        ThemePreview.Dispose()
     End Sub
     Private Shared Sub ThemePreview_ThemeChanged(ByVal Theme As String) Handles ThemePreview.ThemeChanged
         ReloadTheme()
@@ -278,16 +279,18 @@ Public Class Main
     End Sub
 
     Private Shared Sub mnuEditMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditMenu.Click
-        Dim showMe As New frmMenuEditor
+        Using showMe As New frmMenuEditor
         ' Apply can fire several times while the modal editor is open, and the menu reloads on
         ' each one.
         AddHandler showMe.Apply, AddressOf ReloadMenu
         showMe.ShowDialog()
+        End Using
     End Sub
     Private Shared Sub mnuEditTheme_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditTheme.Click
-        Dim showme As New frmThemeEditor
+        Using showme As New frmThemeEditor
         AddHandler showme.Apply, AddressOf ReloadTheme
         showme.ShowDialog()
+        End Using
     End Sub
     Private Shared Sub mnuPlugins_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPlugins.Click
         Dim showme As New frmPlugins

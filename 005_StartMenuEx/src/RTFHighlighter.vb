@@ -44,7 +44,8 @@ Friend Class RTFHighlighter
 
         If SingleLine Then
             start2 = RichTextBox.GetFirstCharIndexOfCurrentLine()
-            length2 = RichTextBox.Lines(RichTextBox.GetLineFromCharIndex(start2)).Length
+            ' Up to the end of the text line, which word wrap may show on several screen lines.
+            length2 = If(Text.IndexOf(vbLf, start2) = -1, Text.Length, Text.IndexOf(vbLf, start2)) - start2
         Else
             start2 = 0
             length2 = RichTextBox.TextLength
@@ -128,11 +129,11 @@ Friend Class RTFHighlighter
             SetScrollPos(RichTextBox.Handle, SBS_HORZ, scrollX, True)
             ' SetScrollPos only moves the scroll bar, so a posted scroll message is needed to move
             ' the content too. The low word holds SB_THUMBPOSITION and the high word the position:
-            ' position 3 gives 4 + 3 * &H10000 = 196612.
-            PostMessageA(RichTextBox.Handle, WM_HSCROLL, SB_THUMBPOSITION + &H10000 * scrollX, 0)
+            ' position 3 gives 4 Or 3 << 16 = 196612; the shift keeps positions of 32768 and more.
+            PostMessageA(RichTextBox.Handle, WM_HSCROLL, SB_THUMBPOSITION Or (scrollX << 16), 0)
 
             SetScrollPos(RichTextBox.Handle, SBS_VERT, scrollY, True)
-            PostMessageA(RichTextBox.Handle, WM_VSCROLL, SB_THUMBPOSITION + &H10000 * scrollY, 0)
+            PostMessageA(RichTextBox.Handle, WM_VSCROLL, SB_THUMBPOSITION Or (scrollY << 16), 0)
 
             LockWindowUpdate(Nothing)
         End Sub
@@ -160,8 +161,15 @@ Friend Class RTFHighlighter
             Catch ex As Exception
             End Try
             If Not asm Is Nothing Then
-                For Each t As Type In asm.GetTypes
-                    If t.IsPublic Then
+                Dim types As Type()
+                Try
+                    types = asm.GetTypes
+                Catch ex As ReflectionTypeLoadException
+                    ' A type whose dependency is missing is Nothing here; the others are read.
+                    types = ex.Types
+                End Try
+                For Each t As Type In types
+                    If t IsNot Nothing AndAlso t.IsPublic Then
                         ' Types are matched by the name of their direct base type only, so deeper
                         ' subclasses are not found.
                         If (Not t.BaseType Is Nothing) AndAlso t.BaseType.Name = "StartMenuExMenuItem" Then

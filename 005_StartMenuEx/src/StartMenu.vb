@@ -344,10 +344,12 @@ Public Class StartMenu
             sr.Close()
 
             ' The root item only holds top-level items while the file is parsed. Its children are
-            ' handed to the caller, which puts them on the strip.
+            ' handed to the caller, which puts them on the strip. A file with no lines makes none.
+            If myBaseItem IsNot Nothing Then
             For Each i As ToolStripItem In myBaseItem.DropDownItems
                 Items.Add(i)
             Next
+            End If
         End Sub
     End Class
 End Class

@@ -21,12 +21,12 @@ Public Class frmCheckForUpdates
             ' This runs on the background worker's thread, so the blocking GetResponse call does
             ' not freeze the marquee dialog.
             Dim request As WebRequest = WebRequest.Create(newestAvailableVersion)
-            Dim response As WebResponse = request.GetResponse()
-            Dim reader As New StreamReader(response.GetResponseStream())
+            Using response As WebResponse = request.GetResponse()
+            Using reader As New StreamReader(response.GetResponseStream())
 
             newestWebVersion = reader.ReadToEnd()
-            reader.Close()
-            response.Close()
+            End Using
+            End Using
 
             If newestWebVersion = Application.ProductVersion Then
                 Return checkForUpdatesResult.NoUpdateExists
@@ -48,9 +48,13 @@ Public Class frmCheckForUpdates
 
     Private Sub bwCheckForUpdates_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bwCheckForUpdates.DoWork
         e.Result = CheckForUpdates()
+        ' Cancel, pressed while the check ran, leaves nothing to show.
+        e.Cancel = bwCheckForUpdates.CancellationPending
     End Sub
 
     Private Sub bwCheckForUpdates_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwCheckForUpdates.RunWorkerCompleted
+        ' The dialog closed on Cancel, so a cancelled check shows no message.
+        If e.Cancelled Then Return
         ' e.Result holds the enum value returned from DoWork. CheckForUpdates catches its own
         ' exceptions, so the result is always one of the three cases.
         Select Case CInt(e.Result)

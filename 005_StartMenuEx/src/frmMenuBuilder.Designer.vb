@@ -33,6 +33,7 @@ Partial Class frmMenuBuilder
         '
         Me.tvMenuLayout.Dock = System.Windows.Forms.DockStyle.Fill
         Me.tvMenuLayout.Location = New System.Drawing.Point(0, 0)
+        Me.tvMenuLayout.ContextMenuStrip = Me.cmnuMenuLayout
         Me.tvMenuLayout.Name = "tvMenuLayout"
         Me.tvMenuLayout.Size = New System.Drawing.Size(294, 296)
         Me.tvMenuLayout.TabIndex = 0

@@ -403,8 +403,9 @@ Public Class frmMenuEditor
 
     Private Sub btnFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFind.Click
 
-        Dim frmFind As New frmFindandReplace(rtbMain)
+        Using frmFind As New frmFindandReplace(rtbMain)
         frmFind.ShowDialog()
+        End Using
 
     End Sub
 

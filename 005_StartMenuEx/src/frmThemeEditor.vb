@@ -139,14 +139,15 @@ Public Class frmThemeEditor
             .Text = GetRandomColour(False)
             .TextHighlighted = GetRandomColour(False)
             .Highlight = GetRandomColour(True)
-            ' The image gradient is one solid colour, and the two borders below share another.
+            ' The image gradient is one solid colour, the menu background's, and the two borders
+            ' share the separator's.
             .ImageGradientBegin = menuBackground
             .ImageGradientEnd = menuBackground
             .ImageGradientMiddle = menuBackground
-            .MenuBackground = GetRandomColour(False)
+            .MenuBackground = menuBackground
             .MenuBorder = Seperator
             .MenuItemBorder = Seperator
-            .Seperator = GetRandomColour(False)
+            .Seperator = Seperator
         End With
 
         themeEditor.Theme = Me.theme

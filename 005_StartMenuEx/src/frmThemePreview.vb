@@ -100,7 +100,7 @@ Public Class frmThemePreview
             Dim fi As New System.IO.FileInfo(themeFile)
             ' For example, "Dark.xml" becomes "Dark". This name is what gets stored and compared
             ' with My.Settings.Theme.
-            ThemeName = fi.Name.Replace(fi.Extension, Nothing)
+            ThemeName = IO.Path.GetFileNameWithoutExtension(fi.Name)
 
             Dim lbl As New Label()
             AddHandler lbl.MouseEnter, AddressOf Control_MouseEnter

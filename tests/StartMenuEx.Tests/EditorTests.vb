@@ -28,6 +28,22 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub ThemesDialogNamesAThemeFileWithoutExtension()
+        Dim plain As String = ProgramFolder.Folder & "/user data/themes/Plain"
+        IO.File.Copy(ProgramFolder.Folder & "/user data/themes/-=Smx Classic=-.smxTheme", plain)
+        Try
+            SharedIpc.OnTrayThread(Sub()
+                                       Using dialog As New StartMenuEx.frmThemePreview
+                                           dialog.Show()
+                                           Assert.Contains("Plain", dialog.Controls.Cast(Of Control).Select(Function(p) CStr(p.GetType.GetField("ThemeName")?.GetValue(p))))
+                                       End Using
+                                   End Sub)
+        Finally
+            IO.File.Delete(plain)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ThemeFileNamedInCapitalsLoadsItsColours()
         Dim themes As String = Application.StartupPath & "\user data\themes\"
         IO.File.Copy(themes & "-=Smx Classic=-.smxTheme", ProgramFolder.Folder & "/user data/themes/Navy.SMXTHEME")

@@ -33,6 +33,9 @@ Public Class StartTests
         ' nested items take the parent's submenu size; [IconSize] sets the size of later top-level items
         Assert.Equal(outer.SubMenuIconSize, CType(outer.DropDownItems(0), smx.MenuSystem.StartMenuExMenuItem).IconSize)
         Assert.Equal(smx.Shell.Icons.IconSizes.Large, CType(items(1), smx.MenuSystem.StartMenuExMenuItem).IconSize)
+        ' a menu file with no lines makes an empty menu
+        Assert.Empty(MenuFile.Load("", messages))
+        Assert.Empty(messages)
     End Sub
 
     ''' <summary>Closes the start menu, which opens over the Start button at a press that the tray's own StartMenuHook sees.</summary>
