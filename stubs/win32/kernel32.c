@@ -154,6 +154,8 @@ int SetProcessWorkingSetSize(long process, int min, int max) {
     return 1;
 }
 long GetCurrentProcess(void) { return -1; }
+/* Handles here (the token of advapi32's OpenProcessToken) hold nothing to release. */
+int CloseHandle(long handle) { return handle != 0; }
 int GetCurrentThreadId(void) { return (int)syscall(SYS_gettid); }
 
 /* The global atom table: strings, atoms from 0xC000. */

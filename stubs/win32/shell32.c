@@ -9,9 +9,8 @@
 #include <malloc.h>
 #include <sys/mman.h>
 
-#pragma pack(push, 1)
+/* A 64-bit process's layout: 8-byte packing, 24 bytes. */
 typedef struct { int cbSize; int64_t i64Size; int64_t i64NumItems; } SHQUERYRBINFO;
-#pragma pack(pop)
 
 /* Counts (or, when empty is set, deletes) what a folder holds; returns the bytes. */
 static int64_t walk(const char *dir, int64_t *items, int empty, int top) {
@@ -30,12 +29,14 @@ static int64_t walk(const char *dir, int64_t *items, int empty, int top) {
     return bytes;
 }
 
-/* The bin lies on the root drive: a query for another drive finds it empty. */
+/* The bin lies on the root drive: a query for another drive (Mono lists every mount point)
+ * fails, as for a drive without a bin. */
 static int holds_bin(const char *root) { return !root || !*root || !strcmp(root, "/") || !strcmp(root, "\\"); }
 
 int SHQueryRecycleBin(const char *root, SHQUERYRBINFO *info) {
     char bin[4096]; int64_t items = 0;
-    info->i64Size = holds_bin(root) && shell_folder(10, bin, sizeof bin) ? walk(bin, &items, 0, 1) : 0;
+    if (info->cbSize != sizeof *info || !holds_bin(root) || !shell_folder(10, bin, sizeof bin)) return (int)0x80004005;
+    info->i64Size = walk(bin, &items, 0, 1);
     info->i64NumItems = items;
     return 0;
 }

@@ -68,6 +68,8 @@ Public Class TrayTests
 
     <Fact>
     Public Sub RegistryFixesWriteTheirValues()
+        ' the icon fix mends a missing PersistentHandler key too
+        Registry.ClassesRoot.DeleteSubKeyTree(".ico\PersistentHandler", False)
         TrayItem("mnuFixIcons").PerformClick()
         TrayItem("mnuFixShortcuts").PerformClick()
         TrayItem("mnuFixInternetShortcuts").PerformClick()

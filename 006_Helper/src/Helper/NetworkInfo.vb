@@ -14,8 +14,8 @@ Public Class NetworkInfo
             Dim strHostName As String
             strHostName = Dns.GetHostName()
             Dim iphe As IPHostEntry = Dns.GetHostEntry(strHostName)
-            ' Takes the first address the resolver lists for this host name.
-            Return iphe.AddressList(0)
+            ' Takes the first IPv4 address the resolver lists for this host name, else the first.
+            Return If(iphe.AddressList.FirstOrDefault(Function(a) a.AddressFamily = Sockets.AddressFamily.InterNetwork), iphe.AddressList(0))
         End Get
     End Property
 
@@ -23,10 +23,9 @@ Public Class NetworkInfo
         Try
             ' The counter is created, read and disposed on every call; nothing is cached between
             ' calls.
-            Dim p As New PerformanceCounter("RAS Total", "Bytes Transmitted")
-            Dim v As Long = p.RawValue
-            p.Dispose()
-            Return v
+            Using p As New PerformanceCounter("RAS Total", "Bytes Transmitted")
+                Return p.RawValue
+            End Using
         Catch ex As Exception
             ' Returns -1 on failure, such as when the counter category is not present.
             Return -1
@@ -34,13 +33,12 @@ Public Class NetworkInfo
     End Function
     Public Shared Function GetBytesReceived() As Long
         Try
-            Dim p As New PerformanceCounter("RAS Total", "Bytes Received")
-            Dim v As Long = p.RawValue
-            p.Dispose()
-            Return v
+            Using p As New PerformanceCounter("RAS Total", "Bytes Received")
+                Return p.RawValue
+            End Using
         Catch ex As Exception
-            ' Returns 0 on failure.
-            Return 0
+            ' Returns -1 on failure, as GetBytesTransmitted does.
+            Return -1
         End Try
     End Function
 End Class

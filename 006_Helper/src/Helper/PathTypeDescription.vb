@@ -11,11 +11,14 @@ Public Class PathTypeDescription
         Dim ptr As IntPtr
         Dim ret As Integer
         Try
-            ' The buffer size passed to the shell must match the size allocated here.
-            ptr = Marshal.AllocCoTaskMem(692)
-            ret = SHGetFileInfoW(FullPath, 0, ptr, 692, &H400)
+            ' The buffer size passed to the shell must match the size allocated here. SHFILEINFOW
+            ' holds hIcon, iIcon, dwAttributes, szDisplayName(260) and szTypeName(80): 692 bytes
+            ' in a 32-bit process and 696 in a 64-bit one, with the type name in the last 160.
+            Dim size As Integer = IntPtr.Size + 8 + 520 + 160
+            ptr = Marshal.AllocCoTaskMem(size)
+            ret = SHGetFileInfoW(FullPath, 0, ptr, size, &H400)
             If (ret = 0) Then : Return "" : End If
-            Dim x As New IntPtr((ptr.ToInt32 + 532))
+            Dim x As IntPtr = IntPtr.Add(ptr, size - 160)
             Return Marshal.PtrToStringUni(x)
         Catch ex As Exception
             Return ""

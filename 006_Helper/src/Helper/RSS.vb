@@ -155,6 +155,10 @@ Public Class RSS
         Private WithEvents tmrUpdate As New Timers.Timer(1000 * 60 * 5)
         Private WithEvents bwFeedRefresher As New BackgroundWorker
         Private blnReloadingFeed As Boolean = False
+        ''' <summary>
+        ''' The thread that made the reader, where the timer asks for its reloads.
+        ''' </summary>
+        Private ReadOnly creatorContext As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
 
         Public URL As String = Nothing
         Event FeedRefreshed()
@@ -205,9 +209,10 @@ Public Class RSS
         End Function
 
         Private Sub tmrUpdate_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles tmrUpdate.Elapsed
-            ' Runs on a thread-pool thread; the timer is paused while the reload is requested.
+            ' Runs on a thread-pool thread; the timer is paused while the reload is requested on
+            ' the reader's own thread, so the busy check and FeedRefreshed stay there.
             tmrUpdate.Enabled = False
-            Me.ReloadFeed()
+            If creatorContext IsNot Nothing Then creatorContext.Send(Sub(state) Me.ReloadFeed(), Nothing) Else Me.ReloadFeed()
             tmrUpdate.Enabled = True
         End Sub
         Private Sub bwFeedRefresher_DoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs) Handles bwFeedRefresher.DoWork

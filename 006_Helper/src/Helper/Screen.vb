@@ -40,8 +40,9 @@ Public Class Screen
 
         If (rectActiveWindow.Equals(rectScreenDim)) Then
             Dim lngFlags As Integer = GetWindowLong(ptrActiveWindow, GWL_STYLE)
-            ' The style test passes when the window style has bits set beyond those of WS_CAPTION.
-            If (lngFlags <> (lngFlags And (WS_CAPTION))) Then
+            ' The style test passes when the window has no caption bar: WS_CAPTION's bits are not
+            ' all set.
+            If (lngFlags And WS_CAPTION) <> WS_CAPTION Then
                 Return True
             End If
         End If

@@ -251,8 +251,9 @@ Namespace Helper
                 Case ContextMenuResult.PasteShortcut
                     RePopulateMenu()
                 Case ContextMenuResult.Rename
-                    Dim dlg = New frmRenameDialog(Path)
+                    Using dlg = New frmRenameDialog(Path)
                     dlg.ShowDialog()
+                    End Using
                     RePopulateMenu()
             End Select
         End Sub

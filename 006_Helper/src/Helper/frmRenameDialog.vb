@@ -41,6 +41,8 @@ Public Class frmRenameDialog
 			Catch ex As Exception
 				MessageBox.Show(ex.Message, "Error renaming file or folder.", _
 				  MessageBoxButtons.OK, MessageBoxIcon.Error)
+				' The dialog stays open, so OK is never returned for a failed rename.
+				Exit Sub
 			End Try
 
 
@@ -53,6 +55,7 @@ Public Class frmRenameDialog
 			Catch ex As Exception
 				MessageBox.Show(ex.Message, "Error renaming file or folder.", _
 				  MessageBoxButtons.OK, MessageBoxIcon.Error)
+				Exit Sub
 			End Try
 
 		End If

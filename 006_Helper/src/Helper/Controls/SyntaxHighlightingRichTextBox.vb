@@ -61,11 +61,11 @@ Public Class SyntaxHighlightingRichTextBox
 
             SetScrollPos(tb.Handle, SBS_HORZ, Me.ScrollX, True)
             ' SB_THUMBPOSITION goes in the low word and the position in the high word; position 10
-            ' gives 4 + 655360. SetScrollPos only moves the bar, and the posted message scrolls
-            ' the content.
-            PostMessageA(tb.Handle, WM_HSCROLL, SB_THUMBPOSITION + 65536 * Me.ScrollX, 0)
+            ' gives 4 Or 655360, and the shift keeps positions of 32768 and more. SetScrollPos only
+            ' moves the bar, and the posted message scrolls the content.
+            PostMessageA(tb.Handle, WM_HSCROLL, SB_THUMBPOSITION Or (Me.ScrollX << 16), 0)
             SetScrollPos(tb.Handle, SBS_VERT, Me.ScrollY, True)
-            PostMessageA(tb.Handle, WM_VSCROLL, SB_THUMBPOSITION + 65536 * Me.ScrollY, 0)
+            PostMessageA(tb.Handle, WM_VSCROLL, SB_THUMBPOSITION Or (Me.ScrollY << 16), 0)
             SendMessage(Me.RichTextBox.Handle, WM_SETREDRAW, 1, 0)
 
             Me.RichTextBox.Invalidate(False)
@@ -78,8 +78,9 @@ Public Class SyntaxHighlightingRichTextBox
     End Sub
 
     ''' <summary>
-    ''' undoLocation counts the snapshots before the current point. Undo applies entry undoLocation
-    ''' - 1 and Redo applies entry undoLocation.
+    ''' undoLocation counts the snapshots up to the current point; entry undoLocation - 1 holds
+    ''' the text as it is now. Undo applies entry undoLocation - 2 and Redo applies entry
+    ''' undoLocation.
     ''' </summary>
     Private undoHistory As List(Of UndoInfo)
     Private undoLocation As Integer
@@ -87,7 +88,7 @@ Public Class SyntaxHighlightingRichTextBox
 
     Public Function CanUndo2() As Boolean
         If undoHistory Is Nothing Then Return False
-        If undoHistory.Count > 0 And undoLocation <> 0 Then Return True Else Return False
+        If undoHistory.Count > 0 And undoLocation > 1 Then Return True Else Return False
     End Function
 
     Public Function CanRedo2() As Boolean
@@ -100,7 +101,7 @@ Public Class SyntaxHighlightingRichTextBox
         ' Off while a snapshot is applied, so the TextChanged raised by the Rtf setter records
         ' nothing.
         mustAddAction = False
-        undoHistory.Item(undoLocation - 1).Apply()
+        undoHistory.Item(undoLocation - 2).Apply()
         undoLocation -= 1
         mustAddAction = True
     End Sub
@@ -115,9 +116,9 @@ Public Class SyntaxHighlightingRichTextBox
 
     Private Sub AddAction()
         If undoHistory Is Nothing Then undoHistory = New List(Of UndoInfo)
-        ' Trims to undoLocation + 1 entries before appending. A history of 5 at location 2 becomes
-        ' 3, then 4 at location 3.
-        While undoHistory.Count - 1 > undoLocation
+        ' Trims to undoLocation entries before appending. A history of 5 at location 2 becomes
+        ' 2, then 3 at location 3.
+        While undoHistory.Count > undoLocation
             undoHistory.RemoveAt(undoHistory.Count - 1)
         End While
         Dim undoInfo As New UndoInfo(Me)

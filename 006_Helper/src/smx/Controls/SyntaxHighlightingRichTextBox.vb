@@ -52,11 +52,11 @@ Namespace smx.Controls
                 RichTextBox.SelectionLength = oldLength
                 SetScrollPos(RichTextBox.Handle, SBS_HORZ, scrollX, True)
                 ' The low word of wParam carries SB_THUMBPOSITION and the high word carries the
-                ' position. For example, scrollX 30 gives 4 + 30 * &H10000 = &H1E0004. A position
-                ' of &H8000 or more overflows Integer in the product and throws OverflowException.
-                PostMessageA(RichTextBox.Handle, WM_HSCROLL, SB_THUMBPOSITION + &H10000 * scrollX, 0)
+                ' position. For example, scrollX 30 gives 4 Or 30 << 16 = &H1E0004; the shift keeps
+                ' positions of &H8000 and more.
+                PostMessageA(RichTextBox.Handle, WM_HSCROLL, SB_THUMBPOSITION Or (scrollX << 16), 0)
                 SetScrollPos(RichTextBox.Handle, SBS_VERT, scrollY, True)
-                PostMessageA(RichTextBox.Handle, WM_VSCROLL, SB_THUMBPOSITION + &H10000 * scrollY, 0)
+                PostMessageA(RichTextBox.Handle, WM_VSCROLL, SB_THUMBPOSITION Or (scrollY << 16), 0)
                 ' Unlocking last lets the control repaint once, with the selection and scroll
                 ' already restored.
                 LockWindowUpdate(Nothing)
@@ -400,9 +400,9 @@ Namespace smx.Controls
                     ' The scroll messages are posted, so they run from the message queue after
                     ' this method returns, once redraw is on again. The wParam packing is the same
                     ' as in RTBStabilizer.DeStabilize.
-                    PostMessageA(.Handle, WM_HSCROLL, SB_THUMBPOSITION + &H10000 * Me.ScrollX, 0)
+                    PostMessageA(.Handle, WM_HSCROLL, SB_THUMBPOSITION Or (Me.ScrollX << 16), 0)
                     SetScrollPos(.Handle, SBS_VERT, Me.ScrollY, True)
-                    PostMessageA(.Handle, WM_VSCROLL, SB_THUMBPOSITION + &H10000 * Me.ScrollY, 0)
+                    PostMessageA(.Handle, WM_VSCROLL, SB_THUMBPOSITION Or (Me.ScrollY << 16), 0)
                     SendMessage(.Handle, WM_SETREDRAW, 1, 0)
                     .Invalidate(False)
                 End With

@@ -50,6 +50,12 @@ Namespace smx.Debugging
         Sub DebugTextChanged()
             textBox.Text = DebugLog.Debug
         End Sub
+
+        ' The shared event lets go of a window that is closed or replaced.
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            RemoveHandler DebugLog.Changed, AddressOf DebugTextChanged
+            MyBase.Dispose(disposing)
+        End Sub
     End Class
 
 End Namespace

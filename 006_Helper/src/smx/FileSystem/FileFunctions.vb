@@ -86,17 +86,20 @@ Namespace smx.FileSystem
             Dim info As New IntPtr
             Dim ret As Integer
 
+            ' SHFILEINFOW holds hIcon, iIcon, dwAttributes, szDisplayName(260) and szTypeName(80):
+            ' 692 bytes in a 32-bit process and 696 in a 64-bit one, the type name in the last 160.
+            Dim size As Integer = IntPtr.Size + 8 + 520 + 160
             Try
-                info = Marshal.AllocCoTaskMem(692)
+                info = Marshal.AllocCoTaskMem(size)
                 ret = SHGetFileInfoW(FullPath, _
                         0, _
                         info, _
-                        692, _
+                        size, _
                         &H400)
                 ' A zero return means the shell gave no information. The caller then gets an empty
                 ' string, as it does on any exception.
                 If ret = 0 Then Return ""
-                Dim ptfInfo As New IntPtr(info.ToInt32 + 532)
+                Dim ptfInfo As IntPtr = IntPtr.Add(info, size - 160)
                 Return Marshal.PtrToStringUni(ptfInfo)
             Catch ex As Exception
                 Return ""

@@ -81,7 +81,7 @@ Namespace smx.MenuSystem
                 ' Each wheel turn resets the 200 ms countdown. A running worker is reused, so the
                 ' block lasts until 200 ms after the last turn.
                 IsScrolling = True
-                timeToWait = 200
+                Interlocked.Exchange(timeToWait, 200)
                 If Me.bwAllowSelection Is Nothing Then
                     bwAllowSelection = New BackgroundWorker
                     bwAllowSelection.WorkerSupportsCancellation = True
@@ -145,13 +145,18 @@ Namespace smx.MenuSystem
             ' a multiple of 10 to reach exactly zero.
             While Not timeToWait = 0
                 Thread.Sleep(10)
-                timeToWait -= 10
+                Interlocked.Add(timeToWait, -10)
             End While
         End Sub
 
         Private Sub bwAllowSelection_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwAllowSelection.RunWorkerCompleted
-            ' Raised on the thread that started the worker, so the flag is cleared there.
-            IsScrolling = False
+            ' Raised on the thread that started the worker, so the flag is cleared there, unless a
+            ' wheel turn came after the loop ended: then the wait starts again.
+            If timeToWait <> 0 Then
+                bwAllowSelection.RunWorkerAsync()
+            Else
+                IsScrolling = False
+            End If
         End Sub
     End Class
 End Namespace

@@ -31,6 +31,8 @@ Public MustInherit Class StartMenuExMenuItem
     End Get
     Set(ByVal Value As Integer)
       _iconIndex = Value
+      ' An assigned index stands; the lookup is not run over it.
+      initIconIndex = True
     End Set
   End Property
 
@@ -326,8 +328,9 @@ Public MustInherit Class StartMenuExMenuItem
       Case Shell.ShellContextMenu.ContextMenuResult.Properties
         Call RePopulateMenu()
       Case Shell.ShellContextMenu.ContextMenuResult.Rename
-        Dim l As New Shell.frmRenameDialog(Path)
+        Using l As New Shell.frmRenameDialog(Path)
         l.ShowDialog()
+        End Using
         Call RePopulateMenu()
     End Select
   End Sub

@@ -33,12 +33,11 @@ Namespace smx.Networking
             Try
                 ' Reads the cumulative RawValue of the "RAS Total" counter, not a rate. Any
                 ' failure, such as a missing category, is caught.
-                Dim byteCounter As New Diagnostics.PerformanceCounter("RAS Total", "Bytes Transmitted")
-                Dim val As Long = byteCounter.RawValue
-                byteCounter.Dispose()
-                Return val
+                Using byteCounter As New Diagnostics.PerformanceCounter("RAS Total", "Bytes Transmitted")
+                    Return byteCounter.RawValue
+                End Using
             Catch ex As Exception
-                ' On failure this returns -1, whereas GetBytesReceived returns 0.
+                ' On failure this returns -1, as GetBytesReceived does.
                 Return -1
             End Try
         End Function
@@ -50,13 +49,12 @@ Namespace smx.Networking
         ''' <remarks></remarks>
         Public Shared Function GetBytesReceived() As Long
             Try
-                Dim byteCounter As New Diagnostics.PerformanceCounter("RAS Total", "Bytes Received")
-                Dim val As Long = byteCounter.RawValue
-                byteCounter.Dispose()
-                Return val
+                Using byteCounter As New Diagnostics.PerformanceCounter("RAS Total", "Bytes Received")
+                    Return byteCounter.RawValue
+                End Using
             Catch ex As Exception
-                ' On failure this returns 0, the same value as a real zero count.
-                Return 0
+                ' On failure this returns -1, as GetBytesTransmitted does, never a real count.
+                Return -1
             End Try
         End Function
 

@@ -54,7 +54,8 @@ Namespace smx.Screen
                 ' se pare ca un program utilizeaza tot ecranul...
                 Dim style As Integer
                 style = Screen.GetWindowLong(hWnd, GWL_STYLE)
-                If style <> (style And WS_CAPTION) Then
+                ' A full screen app shows no caption bar: WS_CAPTION's bits are not all set.
+                If (style And WS_CAPTION) <> WS_CAPTION Then
                     Return True
                 End If
             End If

@@ -22,6 +22,7 @@ Public Class Power
     Private Declare Function OpenProcessToken Lib "advapi32" (ByVal ProcessHandle As Integer, ByVal DesiredAccess As Integer, ByRef TokenHandle As Integer) As Integer
     Private Declare Function LookupPrivilegeValue Lib "advapi32" Alias "LookupPrivilegeValueA" (ByVal lpSystemName As String, ByVal lpName As String, ByRef lpLuid As LUID) As Integer
     Private Declare Function AdjustTokenPrivileges Lib "advapi32" (ByVal TokenHandle As Integer, ByVal DisableAllPrivileges As Integer, ByRef NewState As TOKEN_PRIVILEGES, ByVal BufferLength As Integer, ByRef PreviousState As TOKEN_PRIVILEGES, ByRef ReturnLength As Integer) As Integer
+    Private Declare Function CloseHandle Lib "kernel32" (ByVal hObject As Integer) As Integer
     ''' <summary>
     ''' Enables SeShutdownPrivilege on this process's token, which Windows requires before
     ''' ExitWindowsEx can shut down or restart.
@@ -48,6 +49,7 @@ Public Class Power
         ' The results of the token calls are not checked, so a failure here only shows when
         ' ExitWindowsEx does nothing.
         Call AdjustTokenPrivileges(tokenHand, 0, tPResult, Len(tPPrevious), tPPrevious, rtn)
+        Call CloseHandle(tokenHand)
     End Sub
 
     Public Shared Sub TurnOff()

@@ -7,10 +7,20 @@ Namespace smx.Shell
 ''' </summary>
 Public Class RecycleBin
     ''' <summary>
-    ''' Field order and packing have to match what SHQueryRecycleBin writes.
+    ''' Field order and packing have to match what SHQueryRecycleBin writes: packed to 1 byte in
+    ''' a 32-bit process; a 64-bit one uses SHQUERYRBINFO64.
     ''' </summary>
     <StructLayout(LayoutKind.Sequential, Pack:=1)> _
     Private Structure SHQUERYRBINFO
+        Public cbSize As Integer
+        Public i64Size As Long
+        Public i64NumItems As Long
+    End Structure
+    ''' <summary>
+    ''' The same fields with a 64-bit process's 8-byte packing, 24 bytes.
+    ''' </summary>
+    <StructLayout(LayoutKind.Sequential, Pack:=8)> _
+    Private Structure SHQUERYRBINFO64
         Public cbSize As Integer
         Public i64Size As Long
         Public i64NumItems As Long
@@ -25,6 +35,7 @@ Public Class RecycleBin
     End Structure
 
     Private Declare Auto Function SHQueryRecycleBin Lib "shell32.dll" (ByVal pszRootPath As String, ByRef pSHQueryRBInfo As SHQUERYRBINFO) As Integer
+    Private Declare Auto Function SHQueryRecycleBin Lib "shell32.dll" (ByVal pszRootPath As String, ByRef pSHQueryRBInfo As SHQUERYRBINFO64) As Integer
     Private Declare Auto Function SHEmptyRecycleBin Lib "shell32.dll" Alias "SHEmptyRecycleBinA" (ByVal hWnd As IntPtr, <MarshalAs(UnmanagedType.LPStr)> ByVal pszRootPath As String, ByVal dwFlags As Integer) As Integer
     Private Declare Auto Function SHUpdateRecycleBinIcon Lib "shell32.dll" () As Long
 
@@ -43,11 +54,19 @@ Public Class RecycleBin
         Dim Items As Long
         Dim Bytes As Long
         Dim shqrbInfo As New SHQUERYRBINFO
+        Dim shqrbInfo64 As New SHQUERYRBINFO64
         For Each Drive In DriveStrings
             ' cbSize is set before each query because the shell reads it to know the structure
-            ' size.
+            ' size. A drive without a recycle bin fails the query and adds nothing.
+            If IntPtr.Size = 8 Then
+                shqrbInfo64.cbSize = Marshal.SizeOf(GetType(SHQUERYRBINFO64))
+                If SHQueryRecycleBin(Drive, shqrbInfo64) <> 0 Then Continue For
+                Items += shqrbInfo64.i64NumItems
+                Bytes += shqrbInfo64.i64Size
+                Continue For
+            End If
             shqrbInfo.cbSize = Marshal.SizeOf(GetType(SHQUERYRBINFO))
-            SHQueryRecycleBin(Drive, shqrbInfo)
+            If SHQueryRecycleBin(Drive, shqrbInfo) <> 0 Then Continue For
             Items += shqrbInfo.i64NumItems
             Bytes += shqrbInfo.i64Size
         Next

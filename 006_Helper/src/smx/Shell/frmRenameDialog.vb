@@ -30,6 +30,8 @@ Public Class frmRenameDialog
             Catch ex As Exception
                 ' Errors are only shown to the user, never rethrown.
                 System.Windows.Forms.MessageBox.Show(ex.Message, Language.Language.GetString("RENAME", "Error"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                ' The dialog stays open, so OK is never returned for a failed rename.
+                Exit Sub
             End Try
         ElseIf IO.File.Exists(Me.FullPath) Then
             Try
@@ -37,6 +39,7 @@ Public Class frmRenameDialog
                 Rename(Me.FullPath, fi.Directory.FullName & "\" & txtName.Text)
             Catch ex As Exception
                 System.Windows.Forms.MessageBox.Show(ex.Message, Language.Language.GetString("RENAME", "Error"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
             End Try
         End If
 

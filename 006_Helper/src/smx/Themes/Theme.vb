@@ -183,8 +183,12 @@ Namespace smx.Themes
                 Dim Ser As New XmlSerializer(GetType(Theme))
                 Dim TR As StringReader = New StringReader(Theme)
                 Dim obj As Theme = CType(Ser.Deserialize(TR), Theme)
-                ' Any exception here, including one from Save, falls through to the INI attempt.
-                obj.Save(FileName)
+                ' An exception here falls through to the INI attempt. A file that can't be
+                ' rewritten still gives the theme it holds.
+                Try
+                    obj.Save(FileName)
+                Catch
+                End Try
 
                 Return obj
             Catch exc As Exception

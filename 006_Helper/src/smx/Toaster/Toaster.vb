@@ -141,14 +141,20 @@ Namespace smx.Toaster
       FooterItems.AddRange(items)
       SetupControls()
     End Sub
+    ''' <summary>
+    ''' The temporary file the browser shows, deleted when the next one replaces it.
+    ''' </summary>
+    Private htmlFile As String
     Private Sub LoadHtml(ByVal html As String)
       Dim name As String = Path.GetTempFileName()
-      Dim sw As StreamWriter = New StreamWriter(name)
       ' The body is wrapped in html tags and written to a new temporary file, and the browser
       ' navigates to that file.
+      Using sw As StreamWriter = New StreamWriter(name)
       sw.Write("<html>" + vbCrLf + html + vbCrLf + "</html>")
-      sw.Close()
+      End Using
       browser.Navigate(name)
+      If htmlFile IsNot Nothing Then File.Delete(htmlFile)
+      htmlFile = name
     End Sub
 
     Public ReadOnly Property Visible() As Boolean
@@ -169,7 +175,7 @@ Namespace smx.Toaster
 
       ' Starts just below the working area, 10 px from its right edge, so the slide begins
       ' off-screen.
-      toastForm.Location = New System.Drawing.Point(sd.Width - toastForm.Width - 10, sd.Height)
+      toastForm.Location = New System.Drawing.Point(sd.Right - toastForm.Width - 10, sd.Bottom)
       toastForm.Show()
       toastForm.TopMost = False
 
@@ -181,7 +187,7 @@ Namespace smx.Toaster
         ' 10 px, and it can end up to 9 px above the target. Example: height 205 takes 21 steps
         ' and stops 210 px up.
         Thread.Sleep(1)
-        If toastForm.Location.Y <= sd.Height - toastForm.Height Then
+        If toastForm.Location.Y <= sd.Bottom - toastForm.Height Then
           completed = True
         End If
       End While
