@@ -40,8 +40,9 @@ Public Class AllPrograms
     End Function
 
     Public Overrides Function GetIconIndex(ByVal Icons As Icons) As Integer
-        ' With no custom icon set, the icon of the personal Programs folder is shown.
-        If icon Is Nothing Then
+        ' With no custom icon set, the icon of the personal Programs folder is shown. SetProperties
+        ' gives an empty text for an icon left unset.
+        If String.IsNullOrEmpty(icon) Then
             Return Icons.ExtractIcon(System.Environment.GetFolderPath(Environment.SpecialFolder.Programs), Me.IconSize)
         Else
             Return Icons.ExtractIcon(icon, Me.IconSize)
@@ -343,7 +344,6 @@ Public Class AllPrograms
                     Dim currentItem As New File(name, fileEnum.Current.FullName, Me.SubMenuIconSize, Me.SubMenuIconSize)
                     menuItems.Add(currentItem)
                 End While
-                If menuItems.Count <> 0 Then menuItems.AddRange(menuItems.ToArray)
             End If
             directories.Clear()
             files.Clear()

@@ -60,8 +60,10 @@ Public Class Folder
         Me.path = path.Replace("#STARTUP#", Environment.GetFolderPath(Environment.SpecialFolder.Startup))
         Me.path = path.Replace("#SYSTEM#", Environment.GetFolderPath(Environment.SpecialFolder.System))
         Me.path = path.Replace("#TEMPLATES#", Environment.GetFolderPath(Environment.SpecialFolder.Templates))
-        ' Trailing backslashes are dropped, so "C:\" becomes "C:".
+        ' Trailing backslashes are dropped, so "C:\Data\" becomes "C:\Data"; a drive root keeps
+        ' one, "C:\", as "C:" would name the current folder on that drive.
         Me.path = Me.path.TrimEnd("\".ToCharArray)
+        If Me.path.Length = 2 AndAlso Me.path.EndsWith(":") Then Me.path &= "\"
     End Sub
     Public Overrides Function ContainsSubMenus() As Boolean
         Return True
@@ -144,9 +146,6 @@ Public Class Folder
                 toolStripItems.Add(tsFile)
             Loop
 
-            If toolStripItems.Count <> 0 Then
-                toolStripItems.AddRange(toolStripItems.ToArray)
-            End If
         End If
 
         dirs.Clear()

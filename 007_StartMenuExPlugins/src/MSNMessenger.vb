@@ -801,7 +801,7 @@ Public Class MSNMessenger
 
         Private Sub mnuSendFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSendFile.Click
 
-            Dim ofd As New System.Windows.Forms.OpenFileDialog
+            Using ofd As New System.Windows.Forms.OpenFileDialog
 
             ' A cancelled dialog sends nothing. Only NotImplementedException is caught below; any
             ' other exception from SendFile reaches the caller.
@@ -821,6 +821,7 @@ Public Class MSNMessenger
                 End Try
 
             End If
+            End Using
 
         End Sub
 

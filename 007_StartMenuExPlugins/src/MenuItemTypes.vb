@@ -617,10 +617,11 @@ Public Class Exec
     End Function
 
     ''' <summary>
-    ''' With no icon configured, the icon is taken from the executable at path.
+    ''' With no icon configured (SetProperties gives an empty text for it), the icon is taken
+    ''' from the executable at path.
     ''' </summary>
     Public Overrides Function GetIconIndex(ByVal Icons As smx.Shell.Icons) As Integer
-        If icon Is Nothing Then
+        If String.IsNullOrEmpty(icon) Then
             Return Icons.ExtractIcon(path, Me.IconSize)
         Else
             Return Icons.ExtractIcon(icon, Me.IconSize)

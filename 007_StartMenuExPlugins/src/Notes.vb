@@ -55,7 +55,10 @@ Public Class Notes
 
     Public Overrides Sub MenuOpening()
         ' Clearing is required because each open would otherwise add another header and
-        ' another notes control.
+        ' another notes control. The earlier ones are disposed, hosted control and all.
+        For Each earlier As ToolStripItem In Me.DropDownItems.Cast(Of ToolStripItem).ToArray
+            earlier.Dispose()
+        Next
         Me.DropDownItems.Clear()
         AddHeaderItem()
         ' The hosted control needs no image column, so the margin is hidden.

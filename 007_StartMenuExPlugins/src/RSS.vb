@@ -219,8 +219,9 @@ Public Class RSS
                 If Uri.TryCreate(Me.url, UriKind.Absolute, link) AndAlso (link.Scheme = Uri.UriSchemeHttp OrElse link.Scheme = Uri.UriSchemeHttps) Then
                     Process.Start(Me.url)
                     ' The link is recorded as read only after Process.Start returns, so a failed
-                    ' launch jumps to the catch and the entry stays unread.
-                    My.Settings.ReadRSSEntries.Add(Me.url)
+                    ' launch jumps to the catch and the entry stays unread. It is recorded once, so
+                    ' a right click marks it unread again.
+                    If Not My.Settings.ReadRSSEntries.Contains(Me.url) Then My.Settings.ReadRSSEntries.Add(Me.url)
                     My.Settings.Save()
                 End If
             Catch ex As Exception

@@ -223,9 +223,9 @@ Public Class RecentDocuments
 				' file.
 				For Each f As String In System.IO.Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.Recent))
 					Try
-						' Desktop.ini is kept. The test is a case-sensitive suffix match on
-						' the full path.
-						If Not f.EndsWith("Desktop.ini") Then
+						' Desktop.ini is kept, whatever its letter case. The test is a suffix
+						' match on the full path.
+						If Not f.EndsWith("Desktop.ini", StringComparison.OrdinalIgnoreCase) Then
 							System.IO.File.Delete(f)
 						End If
 					Catch ex As Exception

@@ -45,6 +45,10 @@ Public Class UserName
             Graphics.DrawPath(Pens.Black, Ret)
 
             Graphics.DrawImage(Thumb, 2, 2, Size.Width - 4, Size.Height - 4)
+            ' Only the bordered picture is kept; the file is let go.
+            Graphics.Dispose()
+            Thumb.Dispose()
+            BiggestPicture.Dispose()
 
             Image = BorderedPicture
         Catch
