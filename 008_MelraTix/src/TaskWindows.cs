@@ -586,9 +586,20 @@ namespace smx.Shell
 
 			[DllImport("user32.dll", CharSet = CharSet.Ansi, SetLastError = true, ExactSpelling = true)]
 			private static extern bool DeregisterShellHookWindow(IntPtr hWnd);
+
+			[DllImport("user32.dll", CharSet = CharSet.Ansi, SetLastError = true)]
+			private static extern int RegisterWindowMessage(string lpString);
+
+			/// <summary>
+			/// The number of the shell hook message, which Windows gives out anew in each session.
+			/// </summary>
+			private readonly int shellHookMessage = RegisterWindowMessage("SHELLHOOK");
 									
 			private enum ShellHookMessages
 			{
+				/// <summary>
+				/// Stands in WndProc for the registered shell hook message, shellHookMessage.
+				/// </summary>
 				WM_SHELLHOOKMESSAGE = 0xC02A,
 				HSHELL_WINDOWCREATED = 1,
 				HSHELL_WINDOWDESTROYED = 2,
@@ -633,7 +644,7 @@ namespace smx.Shell
 					
 			protected override void WndProc(ref Message m)
 			{
-				switch (m.Msg)
+				switch (m.Msg == shellHookMessage ? (int)ShellHookMessages.WM_SHELLHOOKMESSAGE : 0)
 				{
 					case (int)ShellHookMessages.WM_SHELLHOOKMESSAGE:
 						

@@ -3,6 +3,7 @@
 #include "x11.h"
 #include <unistd.h>
 #include <sys/mman.h>
+#include <strings.h>
 #include <sys/syscall.h>
 #include <X11/keysym.h>
 
@@ -347,6 +348,16 @@ int SetWindowPos(unsigned long w, long after, int x, int y, int cx, int cy, int 
 int GetClassLongA(unsigned long w, int index) { (void)w; (void)index; return 0; }
 int GetClassLong(unsigned long w, int index) { return GetClassLongA(w, index); }
 int RegisterShellHookWindow(unsigned long w) { return w != 0; }
+/* Message numbers by name, from 0xC000 on, the same name giving the same number in this process. */
+int RegisterWindowMessageA(const char *name) {
+    static char names[256][128]; static int count;
+    if (!name || !*name) return 0;
+    for (int i = 0; i < count; i++) if (!strcasecmp(names[i], name)) return 0xC000 + i;
+    if (count == 256) return 0;
+    snprintf(names[count], sizeof names[count], "%s", name);
+    return 0xC000 + count++;
+}
+int RegisterWindowMessage(const char *name) { return RegisterWindowMessageA(name); }
 int DeregisterShellHookWindow(unsigned long w) { return w != 0; }
 
 int ExitWindowsEx(int flags, int reserved) {
