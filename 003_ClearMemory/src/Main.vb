@@ -7,7 +7,7 @@ Imports System.Threading
 Public Class Main
     ''' <summary>
     ''' The 64-bit figures of GlobalMemoryStatusEx, the same in 32-bit and 64-bit processes and
-    ''' above 4 GB; dwLength must hold the structure's size, 64 bytes.
+    ''' above 4 GB; dwLength must hold the structure's size.
     ''' </summary>
     Structure MEMORYSTATUS
         Public dwLength As Integer
@@ -28,7 +28,7 @@ Public Class Main
     Dim font1 As Font = New Font("Tahoma", 7)
     Dim xd As String = vbNewLine
 
-    Dim mem As New MEMORYSTATUS With {.dwLength = 64}
+    Dim mem As New MEMORYSTATUS With {.dwLength = Runtime.InteropServices.Marshal.SizeOf(GetType(MEMORYSTATUS))}
     Dim thread As Threading.Thread
     ''' <summary>
     ''' Callers pick these by index 0–5, and loadlanguage overwrites them in the same order. {0} is
