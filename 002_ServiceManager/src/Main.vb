@@ -58,7 +58,7 @@ Public Class Main
                 ' Column 5 holds the service name, which is the key into services and the registry
                 ' subkey that every toolbar action uses.
                 item.SubItems.Add(service.ServiceName)
-                ' Blue is set after red so it wins. LV_SelectedIndexChanged reads blue as the flag
+                ' Blue is set after red so it wins. ServiceList_SelectedIndexChanged reads blue as the flag
                 ' that turns off Disable and Delete.
                 If exist(important, item.Text) Then
                     item.ForeColor = Color.Blue
@@ -80,7 +80,7 @@ Public Class Main
             End Try
         Next
     End Sub
-    Private Sub TV_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles GroupTree.AfterSelect
+    Private Sub GroupTree_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles GroupTree.AfterSelect
         ServiceList.Items.Clear()
         Select Case e.Node.Name
             Case "all"
@@ -166,12 +166,12 @@ Public Class Main
     Public Overloads Overrides Sub Refresh()
         ' Clearing SelectedNode before restoring it makes AfterSelect fire again even when the
         ' same node stays selected, so the list is rebuilt from the freshly detected items.
-        Dim select1 As Object = GroupTree.SelectedNode
+        Dim selectedNode As Object = GroupTree.SelectedNode
         detect()
         GroupTree.SelectedNode = Nothing
-        GroupTree.SelectedNode = select1
+        GroupTree.SelectedNode = selectedNode
     End Sub
-    Private Sub Butrun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Butstart.Click
+    Private Sub Butstart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Butstart.Click
         If ServiceList.SelectedItems.Count > 0 Then
             ProgressBar.Value = 0
             ' Integer division: 3 selected gives a step of 33 and the bar ends at 99; more than
@@ -196,7 +196,7 @@ Public Class Main
             ProgressBar.Value = 0
             ProgressBar.Step = 100 \ ServiceList.SelectedItems.Count
             For Each item As ListViewItem In ServiceList.SelectedItems
-                ' As in Butrun_Click, a service that refuses to stop is skipped and the bar still advances.
+                ' As in Butstart_Click, a service that refuses to stop is skipped and the bar still advances.
                 Try
                     If services(item.SubItems(5).Text).CanStop Then
                         services(item.SubItems(5).Text).Stop()
@@ -246,10 +246,10 @@ Public Class Main
 
     Private Sub Butoptimize_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Butoptimize.Click
         Optimize.ShowDialog()
-        Dim select11 As Object = GroupTree.SelectedNode
+        Dim selectedNode As Object = GroupTree.SelectedNode
         detect()
         GroupTree.SelectedNode = Nothing
-        GroupTree.SelectedNode = select11
+        GroupTree.SelectedNode = selectedNode
     End Sub
     Private Sub Butedit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Butedit.Click
         If ServiceList.SelectedItems.Count > 0 Then
@@ -260,7 +260,7 @@ Public Class Main
         End If
     End Sub
 
-    Private Sub LV_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ServiceList.SelectedIndexChanged
+    Private Sub ServiceList_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ServiceList.SelectedIndexChanged
         If ServiceList.SelectedItems.Count > 0 Then
             Dim item As ListViewItem = ServiceList.SelectedItems(0)
             Butdisable.Enabled = Not (item.ForeColor = Color.Blue)
@@ -291,11 +291,11 @@ Public Class Main
         r.ReadLine()
         ' One line is read per entry, in this order, so the language file must list its texts in
         ' the same sequence.
-        Dim object1() As Object = {GroupTree.Nodes(0), GroupTree.Nodes(0).Nodes(0), GroupTree.Nodes(0).Nodes(0).Nodes(0), GroupTree.Nodes(0).Nodes(0).Nodes(1), GroupTree.Nodes(0).Nodes(1), GroupTree.Nodes(0).Nodes(2), GroupTree.Nodes(0).Nodes(3), GroupTree.Nodes(0).Nodes(3).Nodes(0), GroupTree.Nodes(0).Nodes(3).Nodes(1), ServiceList.Columns(4), Butoptimize, Butstart, Butstop, Butbrowse}
-        For Each object0 As Object In object1
+        Dim translated() As Object = {GroupTree.Nodes(0), GroupTree.Nodes(0).Nodes(0), GroupTree.Nodes(0).Nodes(0).Nodes(0), GroupTree.Nodes(0).Nodes(0).Nodes(1), GroupTree.Nodes(0).Nodes(1), GroupTree.Nodes(0).Nodes(2), GroupTree.Nodes(0).Nodes(3), GroupTree.Nodes(0).Nodes(3).Nodes(0), GroupTree.Nodes(0).Nodes(3).Nodes(1), ServiceList.Columns(4), Butoptimize, Butstart, Butstop, Butbrowse}
+        For Each target As Object In translated
             ' Late-bound assignment, because TreeNode, ColumnHeader and ToolStripButton share no
             ' common Text member.
-            object0.text = r.ReadLine.Replace("{ENTER}", NewLine)
+            target.text = r.ReadLine.Replace("{ENTER}", NewLine)
         Next
         ServiceList.Columns(1).Text = GroupTree.Nodes(0).Nodes(0).Text
         ServiceList.Columns(2).Text = GroupTree.Nodes(0).Nodes(1).Text

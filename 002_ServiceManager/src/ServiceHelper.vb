@@ -30,7 +30,7 @@ Public Module ServiceHelper
     End Property
 
     Public Function loadgeneralword() As String()
-        Dim generalword As New List(Of String), k As Integer
+        Dim generalword As New List(Of String)
         Using sr As StreamReader = File.OpenText(My.Application.Info.DirectoryPath & "\Language\" & language & ".txt")
         ' The file must contain a "[GENERAL]" line, matched in any letter case. This loop has no
         ' other exit and skips every line up to and including it.
@@ -46,7 +46,6 @@ Public Module ServiceHelper
             ' line must be at least three characters long. The closing "END" line is added too, as
             ' the last element.
             generalword.Add(ans.Substring(3))
-            k += 1
         Loop Until ans = "END"
         End Using
         Return generalword.ToArray()
@@ -65,8 +64,8 @@ Public Module ServiceHelper
             index = 0
         End If
 
-        Dim hindex As Integer = index, hicon As Integer, hsmall As Integer
-        ExtractIconEx(filepath, hindex, hicon, hsmall, 1)
+        Dim hicon As Integer, hsmall As Integer
+        ExtractIconEx(filepath, index, hicon, hsmall, 1)
         DestroyIcon(New IntPtr(hsmall))
         ' Zero means no icon was extracted. The shared default icon is returned instead, so dficon
         ' must be set before this is called.
