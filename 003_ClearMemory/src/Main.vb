@@ -9,7 +9,7 @@ Public Class Main
     ''' The 64-bit figures of GlobalMemoryStatusEx, the same in 32-bit and 64-bit processes and
     ''' above 4 GB; dwLength must hold the structure's size.
     ''' </summary>
-    Structure MEMORYSTATUS
+    Structure MEMORYSTATUSEX
         Public dwLength As Integer
         Public dwMemoryLoad As Integer
         Public dwTotalPhys As Long
@@ -25,10 +25,10 @@ Public Class Main
     Dim start As Integer = 359
     Dim total, free, used, totalpf, freepf As Long
     Dim dv As Decimal
-    Dim font1 As Font = New Font("Tahoma", 7)
-    Dim xd As String = vbNewLine
+    Dim labelFont As Font = New Font("Tahoma", 7)
+    Dim lineBreak As String = vbNewLine
 
-    Dim mem As New MEMORYSTATUS With {.dwLength = Runtime.InteropServices.Marshal.SizeOf(GetType(MEMORYSTATUS))}
+    Dim mem As New MEMORYSTATUSEX With {.dwLength = Runtime.InteropServices.Marshal.SizeOf(GetType(MEMORYSTATUSEX))}
     Dim thread As Threading.Thread
     ''' <summary>
     ''' Callers pick these by index 0–5, and loadlanguage overwrites them in the same order. {0} is
@@ -37,7 +37,7 @@ Public Class Main
     Dim str() As String = {"Đang kiểm tra % CPU", "CPU đang bận", "Đang xóa RAM {0} %", "Xong rồi", "Bộ nhớ ở dưới mức {0} MB", "Chương trình sẽ kiểm tra lại RAM và CPU sau 60 giây nữa"}
     <Runtime.InteropServices.DllImport("kernel32.dll", CharSet:=Runtime.InteropServices.CharSet.Auto, SetLastError:=True)> Private Shared Function SetProcessWorkingSetSize(ByVal ByValprocHandle As IntPtr, ByVal min As Integer, ByVal max As Integer) As Integer
     End Function
-    Declare Sub GlobalMemoryStatus Lib "kernel32.dll" Alias "GlobalMemoryStatusEx" (ByRef lpBuffer As MEMORYSTATUS)
+    Declare Sub GlobalMemoryStatusEx Lib "kernel32.dll" (ByRef lpBuffer As MEMORYSTATUSEX)
     Private Sub Main_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         If thread IsNot Nothing Then
             thread.Abort()
@@ -58,7 +58,7 @@ Public Class Main
                 MessageBox.Show(ex.Message)
             End Try
         End If
-        GlobalMemoryStatus(mem)
+        GlobalMemoryStatusEx(mem)
         total = mem.dwTotalPhys
         totalpf = mem.dwTotalPageFile
         dv = 100 / total
@@ -66,7 +66,7 @@ Public Class Main
         PB.Image = New Bitmap(420, 134, Imaging.PixelFormat.Format32bppArgb)
         Lbram2.Text = total / 1024 & " KB"
         Lbpf2.Text = totalpf / 1024 & " KB"
-        draw1()
+        drawFrame()
         refreshlb()
         Tm.Start()
         ' Caps the auto-clear limit at half of RAM minus 64 MB; 4096 MB total gives (4096 - 64) /
@@ -111,17 +111,17 @@ Public Class Main
             End If
         End If
     End Sub
-    Sub draw1()
+    Sub drawFrame()
         Using gr As Graphics = Graphics.FromImage(PB.Image)
         gr.Clear(Color.Black)
-        gr.DrawString(CInt(total / 1024 / 1024) & " MB", font1, Brushes.LimeGreen, 2, 5)
-        gr.DrawString(CInt(total / 1024 / 1024 / 2) & " MB", font1, Brushes.LimeGreen, 2, 60)
-        gr.DrawString("0 B", font1, Brushes.LimeGreen, 2, 115)
+        gr.DrawString(CInt(total / 1024 / 1024) & " MB", labelFont, Brushes.LimeGreen, 2, 5)
+        gr.DrawString(CInt(total / 1024 / 1024 / 2) & " MB", labelFont, Brushes.LimeGreen, 2, 60)
+        gr.DrawString("0 B", labelFont, Brushes.LimeGreen, 2, 115)
         gr.DrawRectangle(Pens.LimeGreen, 50, 5, 360, 120)
         End Using
     End Sub
     Private Sub Tm_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Tm.Tick
-        GlobalMemoryStatus(mem)
+        GlobalMemoryStatusEx(mem)
         draw()
         refreshlb()
     End Sub
@@ -177,9 +177,8 @@ Public Class Main
         detect()
     End Sub
     Sub detect()
-        Dim reg = Microsoft.Win32.Registry.CurrentUser
         Dim check As String
-        Using k = reg.CreateSubKey("Software\VELDEDEX\RegToy")
+        Using k = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\VELDEDEX\RegToy")
         check = k.GetValue("MonitorCPUUsage", Nothing)
         ' Booleans are stored as the strings "True" and "False". An absent value writes the
         ' default and applies it to the control.
@@ -191,12 +190,12 @@ Public Class Main
         End If
         ' An Integer compared with Nothing is a test for 0, so a stored 0 counts as missing and
         ' the default is written back.
-        Dim a As Integer = k.GetValue("CPUUsageUnder", Nothing)
-        If a = Nothing Then
+        Dim cpuLimit As Integer = k.GetValue("CPUUsageUnder", Nothing)
+        If cpuLimit = Nothing Then
             k.SetValue("CPUUsageUnder", 50, Microsoft.Win32.RegistryValueKind.DWord)
             NUDcpu.Value = 50
         Else
-            NUDcpu.Value = a
+            NUDcpu.Value = cpuLimit
         End If
         check = k.GetValue("AutoClear", Nothing)
         If check = Nothing Then
@@ -205,33 +204,32 @@ Public Class Main
         Else
             CBauto.Checked = CBool(check)
         End If
-        Dim b As Integer = k.GetValue("AutoClearAt", Nothing)
-        If b = Nothing Then
+        Dim autoClearAt As Integer = k.GetValue("AutoClearAt", Nothing)
+        If autoClearAt = Nothing Then
             ' The default limit is a quarter of physical RAM in MB; 4096 MB gives 1024.
             k.SetValue("AutoClearAt", CInt(total / 1024 / 1024 / 4), Microsoft.Win32.RegistryValueKind.DWord)
             NUDauto.Value = total / 1024 / 1024 / 4
         Else
-            NUDauto.Value = b
+            NUDauto.Value = autoClearAt
         End If
-        Dim c As Integer = k.GetValue("Interval", Nothing)
-        If c = Nothing Then
+        Dim interval As Integer = k.GetValue("Interval", Nothing)
+        If interval = Nothing Then
             k.SetValue("Interval", 10, Microsoft.Win32.RegistryValueKind.DWord)
             NUDinterval.Value = 10
         Else
-            NUDinterval.Value = c
+            NUDinterval.Value = interval
         End If
-        Dim d As Integer = k.GetValue("Clear", Nothing)
-        If d = Nothing Then
+        Dim clearRate As Integer = k.GetValue("Clear", Nothing)
+        If clearRate = Nothing Then
             k.SetValue("Clear", 75, Microsoft.Win32.RegistryValueKind.DWord)
             TBar.Value = 75
         Else
-            TBar.Value = d
+            TBar.Value = clearRate
         End If
         End Using
     End Sub
     Sub save()
-        Dim reg = Microsoft.Win32.Registry.CurrentUser
-        Using k = reg.CreateSubKey("Software\VELDEDEX\RegToy")
+        Using k = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\VELDEDEX\RegToy")
         k.SetValue("MonitorCPUUsage", CBcpu.Checked)
         k.SetValue("CPUUsageUnder", NUDcpu.Value, Microsoft.Win32.RegistryValueKind.DWord)
         k.SetValue("AutoClear", CBauto.Checked)
@@ -320,18 +318,18 @@ Public Class Main
     End Sub
     Sub clear(ByVal rate As Integer)
         Try
-            Dim sth = New List(Of String)
+            Dim blocks = New List(Of String)
             ' Target free memory is the share not reclaimed plus 1 MB. For example, 2048 MB free
             ' and rate 75 gives k = 512 + 1 = 513 MB.
             Dim k As ULong = My.Computer.Info.AvailablePhysicalMemory * ((100 - rate) / 100) + (1024 * 1024)
             ' Number of 1 KB blocks to allocate: each 512-character string takes 1024 bytes. With
             ' the figures above this is 1535 * 1024 = 1,571,840 blocks.
-            Dim st As Decimal = (My.Computer.Info.AvailablePhysicalMemory - k) / 1024
+            Dim blockCount As Decimal = (My.Computer.Info.AvailablePhysicalMemory - k) / 1024
             Dim j As Integer
             Dim c As Integer
-            For i As Integer = 1 To CInt(st)
-                sth.Add(New String(Chr(0), 512))
-                j = CInt(Math.Ceiling(i / st * 100))
+            For i As Integer = 1 To CInt(blockCount)
+                blocks.Add(New String(Chr(0), 512))
+                j = CInt(Math.Ceiling(i / blockCount * 100))
                 ' c holds the last percent reported, so the label and bar advance once per
                 ' percent. The bar steps by 1 toward its range of 100.
                 If j - c = 1 Then
@@ -357,16 +355,16 @@ Public Class Main
     End Sub
     Sub clearauto(ByVal rate As Integer)
         Try
-            Dim sth = New List(Of String)
+            Dim blocks = New List(Of String)
             ' Same as clear, but keeps a 5 MB margin and reports through tray balloons instead of
             ' the status strip.
             Dim k As ULong = My.Computer.Info.AvailablePhysicalMemory * ((100 - rate) / 100) + (5 * 1024 * 1024)
-            Dim st As Decimal = (My.Computer.Info.AvailablePhysicalMemory - k) / 1024
+            Dim blockCount As Decimal = (My.Computer.Info.AvailablePhysicalMemory - k) / 1024
             Dim j As Integer
             Dim c As Integer
-            For i As Integer = 1 To CInt(st)
-                sth.Add(New String(Chr(0), 512))
-                j = CInt(Math.Ceiling(i / st * 100))
+            For i As Integer = 1 To CInt(blockCount)
+                blocks.Add(New String(Chr(0), 512))
+                j = CInt(Math.Ceiling(i / blockCount * 100))
                 If j - c = 1 Then
                     NI.ShowBalloonTip(1000, str(2).Replace("{0}", j), "RAM = " & CInt(My.Computer.Info.AvailablePhysicalMemory / 1024 / 1024) & " MB", ToolTipIcon.Info)
                     c = c + 1
@@ -407,15 +405,13 @@ Public Class Main
 
         Loop
         sr.ReadLine()
-        Dim str As String
-        Dim i As Integer
+        Dim line As String
         Do
-            str = sr.ReadLine
+            line = sr.ReadLine
             ' Each line loses a 3-character prefix. The END line is added too and becomes an empty
             ' entry.
-            allLine.Add(str.Substring(3))
-            i = i + 1
-        Loop Until str = "END"
+            allLine.Add(line.Substring(3))
+        Loop Until line = "END"
         sr.Close()
         Return allLine.ToArray
     End Function
@@ -426,11 +422,11 @@ Public Class Main
         Loop
         sr.ReadLine()
         ' The file's lines must follow exactly this control order, followed by the str entries.
-        For Each lb As Object In {GBram, GBpf, Lbram, CBcpu, CBauto, Lbinterval, Lbintervalunit, Lbfree, Butopt, Butclear, CMS.Items(3)}
-            lb.text = sr.ReadLine.Replace("{ENTER}", xd)
+        For Each target As Object In {GBram, GBpf, Lbram, CBcpu, CBauto, Lbinterval, Lbintervalunit, Lbfree, Butopt, Butclear, CMS.Items(3)}
+            target.text = sr.ReadLine.Replace("{ENTER}", lineBreak)
         Next
         For i As Integer = 0 To str.Length - 1
-            str(i) = sr.ReadLine.Replace("{ENTER}", xd)
+            str(i) = sr.ReadLine.Replace("{ENTER}", lineBreak)
         Next
         CMS.Items(1).Text = Butopt.Text
         CMS.Items(2).Text = Butclear.Text
