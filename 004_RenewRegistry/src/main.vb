@@ -66,16 +66,13 @@ Public Class main
     ''' Enables one named privilege on the current process token.
     ''' </summary>
     Sub SetPrivilege(ByVal privilege As String)
-        Dim tmpluid As LUID, tkp As TOKEN_PRIVILEGES
-        Dim lBufferNeeded As Integer, lhtoken As Integer, lhproc As Integer, lhtmp As Integer
-        lhproc = GetCurrentProcess()
-        lBufferNeeded = 40
-        lhtmp = OpenProcessToken(lhproc, (TOKEN_ADJUST_PRIVILEGES Or TOKEN_QUERY), lhtoken)
-        lhtmp = LookupPrivilegeValue(Nothing, privilege, tmpluid)
+        Dim tkp As TOKEN_PRIVILEGES
+        Dim lhtoken As Integer
+        OpenProcessToken(GetCurrentProcess(), TOKEN_ADJUST_PRIVILEGES Or TOKEN_QUERY, lhtoken)
+        LookupPrivilegeValue(Nothing, privilege, tkp.luid)
         tkp.PrivilegeCount = 1
         tkp.Attributes = SE_PRIVILEGE_ENABLED
-        tkp.luid = tmpluid
-        lhtmp = AdjustTokenPrivileges(lhtoken, False, tkp, 1024, Nothing, Nothing)
+        AdjustTokenPrivileges(lhtoken, False, tkp, 1024, Nothing, Nothing)
     End Sub
 
 
@@ -124,23 +121,23 @@ Public Class main
 
         ' The lines after the header fill these controls in this order, then the five str entries.
         ' {ENTER} becomes a line break.
-        Dim li() As Object = {Lb, LV.Columns(2), LV.Columns(3), LV.Columns(4), Butbuild, Butok, SLb}
-        For Each i As Object In li
-            i.text = r.ReadLine.Replace("{ENTER}", xd)
+        Dim translated() As Object = {Lb, LV.Columns(2), LV.Columns(3), LV.Columns(4), Butbuild, Butok, SLb}
+        For Each target As Object In translated
+            target.text = r.ReadLine.Replace("{ENTER}", lineBreak)
         Next
 
         For i = 0 To str.Length - 1
-            str(i) = r.ReadLine.Replace("{ENTER}", xd)
+            str(i) = r.ReadLine.Replace("{ENTER}", lineBreak)
         Next
 
-        Dim s As String() = loadgeneralword()
-        LV.Columns(0).Text = s(0)
-        LV.Columns(1).Text = s(18)
+        Dim generalword As String() = loadgeneralword()
+        LV.Columns(0).Text = generalword(0)
+        LV.Columns(1).Text = generalword(18)
         End Using
     End Sub
 
     Public Function loadgeneralword() As String()
-        Dim li As New List(Of String)
+        Dim words As New List(Of String)
         Using r As StreamReader = File.OpenText(My.Application.Info.DirectoryPath & "\Language\" & language & ".txt")
         Do
         Loop Until r.ReadLine().ToUpper = "[GENERAL]"
@@ -149,17 +146,17 @@ Public Class main
         Do
             line = r.ReadLine()
             ' Each line loses its first three characters. Reading stops after the "END" line, and
-            ' at least 19 entries are needed for s(18).
-            li.Add(line.Substring(3))
+            ' at least 19 entries are needed for generalword(18).
+            words.Add(line.Substring(3))
         Loop Until line = "END"
         End Using
-        Return li.ToArray
+        Return words.ToArray
     End Function
 
 #Region "Load ListView"
     Public Sub loadlv()
         Dim rg As RegistryKey, v As String, ds As String
-        Dim s As Char = Environment.SystemDirectory.Substring(0, 1)
+        Dim systemDrive As Char = Environment.SystemDirectory.Substring(0, 1)
 
         rg = Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Control\hivelist")
         For Each i As String In rg.GetValueNames
@@ -176,7 +173,7 @@ Public Class main
                 If v.StartsWith("\Device\HarddiskVolume") Then
                     v = v.Substring(22)
                     v = v.Substring(v.IndexOf("\"))
-                    v = s & ":" & v
+                    v = systemDrive & ":" & v
                     Dim li As ListViewItem = LV.Items.Add(i)
                     li.SubItems.Add(v)
                     If IO.File.Exists(v) Then
@@ -226,13 +223,13 @@ Public Class main
     End Function
 
     ''' <summary>
-    ''' This must stay above str, because field initializers run in textual order and str reads xd.
+    ''' This must stay above str, because field initializers run in textual order and str reads lineBreak.
     ''' </summary>
-    Dim xd As String = vbCrLf
+    Dim lineBreak As String = vbCrLf
 
     Private str() As String = {"Bạn nên đóng tất cả các chương trình khác trước khi tiếp tục , cũng đừng làm gì trong lúc chương trình đang chạy", _
-                               "Đang tạo mới tập tin" & xd & "{0}", _
-                                "Xong rồi , có thể giảm được tất cả {0} KB" & xd & "Chọn những tập tin bạn muốn dùng và bấm 'chấp nhận ...'", _
+                               "Đang tạo mới tập tin" & lineBreak & "{0}", _
+                                "Xong rồi , có thể giảm được tất cả {0} KB" & lineBreak & "Chọn những tập tin bạn muốn dùng và bấm 'chấp nhận ...'", _
                                 "Xong rồi , bạn cần khởi động lại", _
                                 "Bạn cần khởi động lại sau khi tạo mới Registry"}
 
@@ -264,13 +261,13 @@ Public Class main
         PB.Step = 1000 \ LV.CheckedItems.Count
         checkedItems = LV.CheckedItems.Cast(Of ListViewItem).ToArray
         End Sub)
-        Dim TKS As String
+        Dim savedCopy As String
         For Each item As ListViewItem In checkedItems
-            TKS = item.SubItems(1).Text & ".tmp"
+            savedCopy = item.SubItems(1).Text & ".tmp"
             ' The saved copy must not meet an old file of the same name. reg save runs hidden and
             ' would stop to ask before overwriting.
-            If IO.File.Exists(TKS) Then
-                IO.File.Delete(TKS)
+            If IO.File.Exists(savedCopy) Then
+                IO.File.Delete(savedCopy)
             End If
 
             ' The .bak name is where the replaced hive is moved, so any leftover from an earlier
@@ -280,10 +277,10 @@ Public Class main
             End If
 
             ui(Sub() SLb.Text = str(1).Replace("{0}", item.SubItems(1).Text))
-            Shell("reg save """ & getkeyname(item.Text).Replace("""", "") & """ """ & TKS & """", AppWinStyle.Hide, True)
+            Shell("reg save """ & getkeyname(item.Text).Replace("""", "") & """ """ & savedCopy & """", AppWinStyle.Hide, True)
             ui(Sub()
-            If IO.File.Exists(TKS) Then
-                Dim len As Integer = My.Computer.FileSystem.GetFileInfo(TKS).Length
+            If IO.File.Exists(savedCopy) Then
+                Dim len As Integer = My.Computer.FileSystem.GetFileInfo(savedCopy).Length
                 item.SubItems(3).Text = len / 1024
             Else
                 item.SubItems(3).Text = item.SubItems(2).Text
@@ -303,14 +300,14 @@ Public Class main
         Next
 
         ui(Sub()
-        Dim giam As Integer
+        Dim savedKB As Integer
 
         For Each i As ListViewItem In LV.CheckedItems
             ' Sum of KB saved over the hives still checked, such as 2048 - 1536 = 512.
-            giam += i.SubItems(2).Text - i.SubItems(3).Text
+            savedKB += i.SubItems(2).Text - i.SubItems(3).Text
         Next
 
-        SLb.Text = str(2).Replace("{0}", giam)
+        SLb.Text = str(2).Replace("{0}", savedKB)
         TopMost = False
         ControlBox = True
         End Sub)
@@ -320,16 +317,16 @@ Public Class main
         If LV.CheckedItems.Count = 0 Then Exit Sub
         PB.Value = 0
         PB.Step = 1000 \ LV.CheckedItems.Count
-        Dim i As Integer, failure As Integer
+        Dim key As Integer, failure As Integer
         For Each li As ListViewItem In LV.CheckedItems
-            i = OpenRegistryKey(li.Text)
-            If i > 0 Then
+            key = OpenRegistryKey(li.Text)
+            If key > 0 Then
                 ' With no subkey, the whole hive behind the opened key is replaced. The .tmp copy
                 ' takes its place at the next restart, and the current file is kept under the .bak
                 ' name. A hive that fails, such as one with no .tmp copy built, keeps its error code.
-                Dim result As Integer = RegReplaceKey(i, vbNullString, li.SubItems(1).Text & ".tmp", li.SubItems(1).Text & ".bak")
+                Dim result As Integer = RegReplaceKey(key, vbNullString, li.SubItems(1).Text & ".tmp", li.SubItems(1).Text & ".bak")
                 If result <> 0 Then failure = result
-                RegCloseKey(i)
+                RegCloseKey(key)
             End If
             PB.PerformStep()
         Next
@@ -349,20 +346,20 @@ Public Class main
     ''' name has neither prefix or is only the prefix.
     ''' </summary>
     Public Function OpenRegistryKey(ByVal name As String) As Integer
-        Dim i As Integer = 0, ss As String
+        Dim key As Integer = 0, subKey As String
         If name.Length > machine.Length Then
             If name.Substring(0, machine.Length) = machine Then
-                ss = name.Substring(machine.Length, name.Length - machine.Length)
-                RegOpenKey(HKEY_LOCAL_MACHINE, ss, i)
-                Return i
+                subKey = name.Substring(machine.Length, name.Length - machine.Length)
+                RegOpenKey(HKEY_LOCAL_MACHINE, subKey, key)
+                Return key
             End If
         End If
 
         If name.Length > user.Length Then
             If name.Substring(0, user.Length) = user Then
-                ss = name.Substring(user.Length, name.Length - user.Length)
-                RegOpenKey(HKEY_USERS, ss, i)
-                Return i
+                subKey = name.Substring(user.Length, name.Length - user.Length)
+                RegOpenKey(HKEY_USERS, subKey, key)
+                Return key
             End If
         End If
         Return 0
