@@ -332,8 +332,8 @@ Public Class Main
         End Try
     End Sub
     Private Shared Sub mnuCheckForUpdates_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCheckForUpdates.Click
-        Dim Show As New frmCheckForUpdates
-        Show.ShowDialog()
+        Dim showme As New frmCheckForUpdates
+        showme.ShowDialog()
     End Sub
 
     Private Shared Sub hotKey_HotkeyPressed(ByVal sender As Object, ByVal e As System.EventArgs) Handles hotKey.HotkeyPressed

@@ -35,7 +35,7 @@ Friend Class RTFHighlighter
     Public Sub Highlight(ByVal RichTextBox As RichTextBox, ByVal SingleLine As Boolean)
         If RichTextBox.TextLength = 0 Then Return
 
-        Dim length2 As Integer, start2 As Integer
+        Dim length As Integer, start As Integer
         Dim Text As String = RichTextBox.Text
 
         ' This must run before any Select, because Select moves the caret and can scroll.
@@ -43,27 +43,27 @@ Friend Class RTFHighlighter
         stab.Stabilize()
 
         If SingleLine Then
-            start2 = RichTextBox.GetFirstCharIndexOfCurrentLine()
+            start = RichTextBox.GetFirstCharIndexOfCurrentLine()
             ' Up to the end of the text line, which word wrap may show on several screen lines.
-            length2 = If(Text.IndexOf(vbLf, start2) = -1, Text.Length, Text.IndexOf(vbLf, start2)) - start2
+            length = If(Text.IndexOf(vbLf, start) = -1, Text.Length, Text.IndexOf(vbLf, start)) - start
         Else
-            start2 = 0
-            length2 = RichTextBox.TextLength
+            start = 0
+            length = RichTextBox.TextLength
         End If
 
-        RichTextBox.Select(start2, length2)
+        RichTextBox.Select(start, length)
         ' The whole range is reset to black first, so text that no longer matches loses its old
         ' colour.
         RichTextBox.SelectionColor = Color.Black
 
         Dim hi As HighlightInfo
 
-        Dim i As Integer, stop2 As Boolean
+        Dim i As Integer, done As Boolean
 
         ' Entries are applied in list order, so a later entry wins where two matches overlap.
         For Each hi In Highlights
-            i = start2 : stop2 = False
-            While (Not stop2)
+            i = start : done = False
+            While (Not done)
                 If CaseSensitive Then
                     i = Text.IndexOf(hi.HighlightText, i)
                 Else
@@ -71,14 +71,14 @@ Friend Class RTFHighlighter
                 End If
                 ' Matches that start at or past the end of the range stop the search, so
                 ' single-line mode colours only the current line.
-                If (Not i = -1) And (i < (start2 + length2)) Then
+                If (Not i = -1) And (i < (start + length)) Then
                     RichTextBox.Select(i, hi.HighlightText.Length)
                     RichTextBox.SelectionColor = hi.Colour
                     ' Moving on by one character, not by the match length, also finds overlapping
                     ' matches.
                     i = i + 1
                 Else
-                    stop2 = True
+                    done = True
                 End If
             End While
         Next
@@ -151,7 +151,7 @@ Friend Class RTFHighlighter
     End Class
 
     Public Sub LoadPluginHighlights()
-        Dim l As New List(Of StartMenuExMenuItem.ItemProperty)
+        Dim properties As New List(Of StartMenuExMenuItem.ItemProperty)
         Dim ClassNames As New List(Of String)
         For Each filename As String In Directory.GetFiles(Application.StartupPath)
             Dim asm As [Assembly] = Nothing
@@ -177,29 +177,28 @@ Friend Class RTFHighlighter
                             ' A public parameterless constructor is needed. The instance is made
                             ' only to read its Properties.
                             Dim MenuItem As StartMenuExMenuItem = CType(t.InvokeMember(Nothing, BindingFlags.CreateInstance, Nothing, Nothing, Nothing, Nothing), StartMenuExMenuItem)
-                            If Not MenuItem.Properties Is Nothing Then l.AddRange(MenuItem.Properties)
+                            If Not MenuItem.Properties Is Nothing Then properties.AddRange(MenuItem.Properties)
                         End If
                     End If
                 Next
-                asm = Nothing
             End If
         Next
-        Dim sc As New Specialized.StringCollection
+        Dim added As New Specialized.StringCollection
         Dim s As String
         For Each className As String In ClassNames
             s = "[" & className & "]"
             ' One set removes duplicates for both kinds. For example, class Foo gives "[Foo]" and
             ' property Foo gives "Foo=", so the two never collide.
-            If Not sc.Contains(s) Then
-                sc.Add(s)
+            If Not added.Contains(s) Then
+                added.Add(s)
                 Highlights.Add(New HighlightInfo(s, Color.Blue))
             End If
         Next
         Dim stringname As String
-        For Each Prop As StartMenuExMenuItem.ItemProperty In l
+        For Each Prop As StartMenuExMenuItem.ItemProperty In properties
             stringname = Prop.Name & "="
-            If Not sc.Contains(stringname) Then
-                sc.Add(stringname)
+            If Not added.Contains(stringname) Then
+                added.Add(stringname)
                 Highlights.Add(New HighlightInfo(stringname, Color.Green))
             End If
         Next

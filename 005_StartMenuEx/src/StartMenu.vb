@@ -60,10 +60,10 @@ Public Class StartMenu
     Public Sub LoadTheme()
         Dim ThemeFile As String = Application.StartupPath & "\user data\themes\" & My.Settings.Theme & ".smxTheme"
         Try
-            Dim l = smx.Themes.Theme.Load(ThemeFile)
-            Dim c_t As New smx.Themes.StartMenuExColorTable(l)
+            Dim theme = smx.Themes.Theme.Load(ThemeFile)
+            Dim colorTable As New smx.Themes.StartMenuExColorTable(theme)
 
-            Renderer = New smx.Themes.StartMenuExMenuItemRenderer(c_t)
+            Renderer = New smx.Themes.StartMenuExMenuItemRenderer(colorTable)
         Catch ex As Exception
             ' Answering Yes deletes the unreadable theme file. Either way, the default theme is
             ' saved and loaded. If that load fails too, the exception leaves this method.
@@ -75,9 +75,9 @@ Public Class StartMenu
             My.Settings.Save()
 
             ThemeFile = Application.StartupPath & "\user data\themes\" & My.Settings.Theme & ".smxTheme"
-            Dim l2 = smx.Themes.Theme.Load(ThemeFile)
-            Dim c_t2 As New smx.Themes.StartMenuExColorTable(l2)
-            Renderer = New smx.Themes.StartMenuExMenuItemRenderer(c_t2)
+            Dim defaultTheme = smx.Themes.Theme.Load(ThemeFile)
+            Dim defaultColorTable As New smx.Themes.StartMenuExColorTable(defaultTheme)
+            Renderer = New smx.Themes.StartMenuExMenuItemRenderer(defaultColorTable)
         End Try
     End Sub
 
@@ -205,8 +205,7 @@ Public Class StartMenu
                 CType(CreatedItem, smx.MenuSystem.StartMenuExMenuItem).MyParent = CurrentMenu
                 CurrentMenu = CreatedItem
             ElseIf Line.StartsWith("[end]", StringComparison.OrdinalIgnoreCase) Then
-                Dim tmpMenu As ToolStripMenuItem = CType(CurrentMenu, smx.MenuSystem.StartMenuExMenuItem).MyParent
-                CurrentMenu = tmpMenu
+                CurrentMenu = CType(CurrentMenu, smx.MenuSystem.StartMenuExMenuItem).MyParent
             ElseIf Line.StartsWith("[sep]", StringComparison.OrdinalIgnoreCase) Then
                 CurrentMenu.DropDownItems.Add(New ToolStripSeparator)
             ElseIf Line.StartsWith("[IconSize]=Small", StringComparison.OrdinalIgnoreCase) Then
@@ -252,23 +251,15 @@ Public Class StartMenu
                                     If Not (t.BaseType Is Nothing) Then
                                         If t.BaseType.Name = "StartMenuExMenuItem" Then
                                             If t.Name.ToLower = TypeName.ToLower Then
-
-
-                                                Dim typeText As String = t.Name & ControlChars.NewLine
-
                                                 ' The type needs a public parameterless constructor.
                                                 ' Every menu line gets a new instance.
-                                                Dim instance As Object = t.InvokeMember(Nothing, Reflection.BindingFlags.CreateInstance, Nothing, Nothing, Nothing, Nothing)
-                                                Dim menuItem As smx.MenuSystem.StartMenuExMenuItem = CType(instance, smx.MenuSystem.StartMenuExMenuItem)
-                                                Return menuItem
+                                                Return CType(t.InvokeMember(Nothing, Reflection.BindingFlags.CreateInstance, Nothing, Nothing, Nothing, Nothing), smx.MenuSystem.StartMenuExMenuItem)
                                             End If
                                         End If
                                     End If
                                 End If
-                                t = Nothing
                             Next
                         End With
-                        pluginAssembly = Nothing
                     End If
                 Catch ex As Exception
                 End Try
@@ -283,22 +274,22 @@ Public Class StartMenu
             ' the constructor's per-line handler reports it.
             Dim TypeName As String = TextLine.Substring(1, TextLine.IndexOf("]") - 1)
 
-            Dim LoadedItems As smx.MenuSystem.StartMenuExMenuItem = LoadMenuItem(TypeName)
-            If LoadedItems Is Nothing Then
+            Dim LoadedItem As smx.MenuSystem.StartMenuExMenuItem = LoadMenuItem(TypeName)
+            If LoadedItem Is Nothing Then
                 Return Nothing
             End If
 
             ' Top-level items use the file's IconSize as it stands when their line is read. Nested
             ' items take their parent's SubMenuIconSize instead.
             If CurrentMenu.GetType.Equals(GetType(BaseItem)) Then
-                LoadedItems.IconSize = IconSize
+                LoadedItem.IconSize = IconSize
             Else
-                LoadedItems.IconSize = CType(CurrentMenu, smx.MenuSystem.StartMenuExMenuItem).SubMenuIconSize
+                LoadedItem.IconSize = CType(CurrentMenu, smx.MenuSystem.StartMenuExMenuItem).SubMenuIconSize
             End If
 
             ' Nothing follows the brackets. For example, "[Program]" has length 9, which is 7 + 2.
             If TextLine.Length = TypeName.Length + 2 Then
-                Return LoadedItems
+                Return LoadedItem
             End If
 
             TextLine = TextLine.Remove(0, TypeName.Length + 2)
@@ -319,9 +310,9 @@ Public Class StartMenu
                 Next
             End If
 
-            LoadedItems.SetProperties(Properties)
+            LoadedItem.SetProperties(Properties)
 
-            Return LoadedItems
+            Return LoadedItem
         End Function
 
         Public Sub New(ByVal iniFile As String, ByVal menuEvents As SmxEvents)

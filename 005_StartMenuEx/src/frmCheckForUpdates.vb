@@ -14,13 +14,13 @@ Public Class frmCheckForUpdates
     ''' exception along the way becomes ConnectionError.
     ''' </summary>
     Private Function CheckForUpdates() As checkForUpdatesResult
-        Dim newestAvailableVersion As String = "http://downloads.vendor-home.example/smx/currentVersion"
+        Dim versionUrl As String = "http://downloads.vendor-home.example/smx/currentVersion"
 
         Try
             Dim newestWebVersion As String
             ' This runs on the background worker's thread, so the blocking GetResponse call does
             ' not freeze the marquee dialog.
-            Dim request As WebRequest = WebRequest.Create(newestAvailableVersion)
+            Dim request As WebRequest = WebRequest.Create(versionUrl)
             Using response As WebResponse = request.GetResponse()
             Using reader As New StreamReader(response.GetResponseStream())
 

@@ -121,9 +121,7 @@ Public Class frmMenuEditor
 
                                     ' Each listed type must have a public parameterless
                                     ' constructor; one that throws ends the scan of its assembly.
-                                    Dim o As Object = t.InvokeMember(Nothing, System.Reflection.BindingFlags.CreateInstance, Nothing, Nothing, Nothing)
-
-                                    Dim mei As smx.MenuSystem.StartMenuExMenuItem = DirectCast(o, smx.MenuSystem.StartMenuExMenuItem)
+                                    Dim mei As smx.MenuSystem.StartMenuExMenuItem = DirectCast(t.InvokeMember(Nothing, System.Reflection.BindingFlags.CreateInstance, Nothing, Nothing, Nothing), smx.MenuSystem.StartMenuExMenuItem)
 
                                     If mei.Properties IsNot Nothing Then list.AddRange(mei.Properties)
 
@@ -188,14 +186,14 @@ Public Class frmMenuEditor
 
         ' One collection holds both type and property tokens so each token is highlighted once,
         ' even when several plugins declare the same property name.
-        Dim names2 As New Specialized.StringCollection
+        Dim tokens As New Specialized.StringCollection
 
         For Each s As String In names
 
-            Dim s2 As String = String.Format("[{0}]", s)
-            If names2.Contains(s2) = False Then
-                names2.Add(s2)
-                highlighter.Highlights.Add(New smx.Controls.RTFHighlighter.HighlightInfo(s2, Color.Blue))
+            Dim token As String = String.Format("[{0}]", s)
+            If tokens.Contains(token) = False Then
+                tokens.Add(token)
+                highlighter.Highlights.Add(New smx.Controls.RTFHighlighter.HighlightInfo(token, Color.Blue))
             End If
 
         Next
@@ -203,8 +201,8 @@ Public Class frmMenuEditor
         For Each p As smx.MenuSystem.StartMenuExMenuItem.ItemProperty In list
 
             Dim sp As String = String.Format("{0}=", p.Name)
-            If names2.Contains(sp) = False Then
-                names2.Add(sp)
+            If tokens.Contains(sp) = False Then
+                tokens.Add(sp)
 
                 highlighter.Highlights.Add(New smx.Controls.RTFHighlighter.HighlightInfo(sp, Color.Green))
             End If

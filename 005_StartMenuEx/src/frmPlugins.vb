@@ -10,20 +10,20 @@ Public Class frmPlugins
         End Function
     End Class
 
-    Private Sub frmInstalledPlugins_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+    Private Sub frmPlugins_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         Me.Icon = My.Resources.MelraTix
 
         Call Me.LoadPlugins()
     End Sub
 
     Private Sub LoadPlugins()
-        For Each Item As String In IO.Directory.GetFiles(Application.StartupPath)
-            Dim Lang As Reflection.Assembly = Nothing
+        For Each fileName As String In IO.Directory.GetFiles(Application.StartupPath)
+            Dim pluginAssembly As Reflection.Assembly = Nothing
 
             Try
                 ' Every file in the startup folder is tried; files that are not .NET assemblies
-                ' throw here and are skipped with Lang left Nothing.
-                Lang = Reflection.Assembly.LoadFrom(Item)
+                ' throw here and are skipped with pluginAssembly left Nothing.
+                pluginAssembly = Reflection.Assembly.LoadFrom(fileName)
             Catch ex As Exception
 
             End Try
@@ -31,18 +31,15 @@ Public Class frmPlugins
             ' Any failure in GetTypes, the constructor or the cast ends the scan of this assembly
             ' only, so its remaining types are not listed.
             Try
-                If Lang IsNot Nothing Then
-                    With Lang
-                        For Each Type As Type In .GetTypes()
+                If pluginAssembly IsNot Nothing Then
+                    With pluginAssembly
+                        For Each pluginType As Type In .GetTypes()
                             ' Only the direct base type is checked, and by name rather than type
                             ' identity.
-                            If Type.IsPublic AndAlso Type.BaseType IsNot Nothing AndAlso (Type.BaseType.Name = "StartMenuExMenuItem") Then
+                            If pluginType.IsPublic AndAlso pluginType.BaseType IsNot Nothing AndAlso (pluginType.BaseType.Name = "StartMenuExMenuItem") Then
                                 ' Calls the public parameterless constructor.
-                                Dim Inst As Object = Type.InvokeMember(Nothing, BindingFlags.CreateInstance, Nothing, Nothing, Nothing, Nothing)
-                                Dim Obj As StartMenuExMenuItem = CType(Inst, StartMenuExMenuItem)
-
-                                Dim Node As New TreeNode(Type.Name)
-                                Node.Tag = Obj
+                                Dim Node As New TreeNode(pluginType.Name)
+                                Node.Tag = CType(pluginType.InvokeMember(Nothing, BindingFlags.CreateInstance, Nothing, Nothing, Nothing, Nothing), StartMenuExMenuItem)
 
                                 tvPlugins.Nodes.Add(Node)
                             End If

@@ -23,9 +23,7 @@ Public Class frmThemeEditor
 
     Private Sub ApplyThemeToTestMenu()
         cmnuTester.RenderMode = ToolStripRenderMode.Professional
-        Dim s As StartMenuExColorTable = New StartMenuExColorTable(Me.theme)
-        Dim m As StartMenuExMenuItemRenderer = New StartMenuExMenuItemRenderer(s)
-        cmnuTester.Renderer = m
+        cmnuTester.Renderer = New StartMenuExMenuItemRenderer(New StartMenuExColorTable(Me.theme))
     End Sub
 
     Private Sub themeEditor_ThemeChanged()

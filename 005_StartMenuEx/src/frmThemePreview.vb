@@ -88,14 +88,14 @@ Public Class frmThemePreview
 
             Dim menuItem1 = New MenuItemWithSubItems("Menu Item 1")
             mnuStrip.Items.Add(menuItem1)
-            Dim menuItem1b = New MenuItemWithSubItems("Menu Item 2")
-            mnuStrip.Items.Add(menuItem1b)
-            Dim menuItem1c = New MenuItemWithSubItems("Menu Item 3")
-            mnuStrip.Items.Add(menuItem1c)
-            Dim menuItem1d = New ToolStripMenuItem("Menu Item 4")
-            mnuStrip.Items.Add(menuItem1d)
-            Dim menuItem1e = New ToolStripMenuItem("Menu Item 5")
-            mnuStrip.Items.Add(menuItem1e)
+            Dim menuItem2 = New MenuItemWithSubItems("Menu Item 2")
+            mnuStrip.Items.Add(menuItem2)
+            Dim menuItem3 = New MenuItemWithSubItems("Menu Item 3")
+            mnuStrip.Items.Add(menuItem3)
+            Dim menuItem4 = New ToolStripMenuItem("Menu Item 4")
+            mnuStrip.Items.Add(menuItem4)
+            Dim menuItem5 = New ToolStripMenuItem("Menu Item 5")
+            mnuStrip.Items.Add(menuItem5)
 
             Dim fi As New System.IO.FileInfo(themeFile)
             ' For example, "Dark.xml" becomes "Dark". This name is what gets stored and compared
@@ -184,10 +184,7 @@ Public Class frmThemePreview
 
         Public Function LoadTheme(ByVal themeFile As String) As StartMenuExMenuItemRenderer
             Try
-                Dim t As smx.Themes.Theme = smx.Themes.Theme.Load(themeFile)
-                Dim s As New smx.Themes.StartMenuExColorTable(t)
-                Dim m As New smx.Themes.StartMenuExMenuItemRenderer(s)
-                Return m
+                Return New smx.Themes.StartMenuExMenuItemRenderer(New smx.Themes.StartMenuExColorTable(smx.Themes.Theme.Load(themeFile)))
             Catch ex As Exception
                 ' A file that fails to load still gets a sample, with Nothing as the renderer.
                 Return Nothing
