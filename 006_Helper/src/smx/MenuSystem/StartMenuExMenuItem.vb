@@ -196,9 +196,8 @@ Public MustInherit Class StartMenuExMenuItem
     ' move of (3,4) gives 5, which does not start a drag; (4,4) gives about 5.66, which does.
     ' Otherwise False is returned.
     Dim r As New Rectangle(0, 0, Location2.X - Location1.X, Location1.Y - Location2.Y)
-    Dim l As Double = Math.Sqrt(r.Width * r.Width + r.Height * r.Height)
-    r = Nothing
-    If l > 5 Then
+    Dim distance As Double = Math.Sqrt(r.Width * r.Width + r.Height * r.Height)
+    If distance > 5 Then
       Return True
     End If
 

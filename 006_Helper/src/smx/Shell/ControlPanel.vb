@@ -36,27 +36,27 @@ Namespace smx.Shell
         End Function
 
         Private Function GetShellItems() As List(Of FolderItem2)
-            Dim l As New List(Of FolderItem2)
-            Dim t As New Shell32.Shell
-            Dim ControlPanelRoot As Shell32.Folder3 = CType(t.NameSpace(CSIDL.CONTROLS), Shell32.Folder3)
+            Dim items As New List(Of FolderItem2)
+            Dim shellApp As New Shell32.Shell
+            Dim ControlPanelRoot As Shell32.Folder3 = CType(shellApp.NameSpace(CSIDL.CONTROLS), Shell32.Folder3)
             Dim ControlPanelItemsFolder As FolderItems3 = CType(ControlPanelRoot.Items, FolderItems3)
             For Each Item As FolderItem2 In ControlPanelItemsFolder
-                l.Add(Item)
+                items.Add(Item)
             Next
-            Return l
+            Return items
         End Function
 
         Private Function GetCshItems() As List(Of Internal.CShItem)
-            Dim l As New List(Of Internal.CShItem)
-            Dim t As New Internal.CShItem(CSIDL.CONTROLS)
-            Dim ar As ArrayList = t.GetDirectories(False)
+            Dim items As New List(Of Internal.CShItem)
+            Dim controlPanelFolder As New Internal.CShItem(CSIDL.CONTROLS)
+            Dim entries As ArrayList = controlPanelFolder.GetDirectories(False)
             ' Both folders and files are collected because Control Panel entries can appear as
             ' either.
-            ar.AddRange(t.GetFiles)
-            For Each Item As Internal.CShItem In ar
-                l.Add(Item)
+            entries.AddRange(controlPanelFolder.GetFiles)
+            For Each Item As Internal.CShItem In entries
+                items.Add(Item)
             Next
-            Return l
+            Return items
         End Function
 
 

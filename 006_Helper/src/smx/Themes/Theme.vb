@@ -179,18 +179,17 @@ Namespace smx.Themes
         Public Shared Function Load(ByVal FileName As String) As Theme
 
             Try
-                Dim Theme As String = My.Computer.FileSystem.ReadAllText(FileName)
-                Dim Ser As New XmlSerializer(GetType(Theme))
-                Dim TR As StringReader = New StringReader(Theme)
-                Dim obj As Theme = CType(Ser.Deserialize(TR), Theme)
+                Dim xml As String = My.Computer.FileSystem.ReadAllText(FileName)
+                Dim serializer As New XmlSerializer(GetType(Theme))
+                Dim loaded As Theme = CType(serializer.Deserialize(New StringReader(xml)), Theme)
                 ' An exception here falls through to the INI attempt. A file that can't be
                 ' rewritten still gives the theme it holds.
                 Try
-                    obj.Save(FileName)
+                    loaded.Save(FileName)
                 Catch
                 End Try
 
-                Return obj
+                Return loaded
             Catch exc As Exception
             End Try
 

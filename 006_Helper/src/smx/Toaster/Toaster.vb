@@ -171,11 +171,11 @@ Namespace smx.Toaster
       Animate(speedOfAnimation)
     End Sub
     Private Sub Animate(ByVal speedOfAnimation As TimeSpan)
-      Dim sd As Rectangle = System.Windows.Forms.Screen.GetWorkingArea(Control.MousePosition)
+      Dim workingArea As Rectangle = System.Windows.Forms.Screen.GetWorkingArea(Control.MousePosition)
 
       ' Starts just below the working area, 10 px from its right edge, so the slide begins
       ' off-screen.
-      toastForm.Location = New System.Drawing.Point(sd.Right - toastForm.Width - 10, sd.Bottom)
+      toastForm.Location = New System.Drawing.Point(workingArea.Right - toastForm.Width - 10, workingArea.Bottom)
       toastForm.Show()
       toastForm.TopMost = False
 
@@ -187,7 +187,7 @@ Namespace smx.Toaster
         ' 10 px, and it can end up to 9 px above the target. Example: height 205 takes 21 steps
         ' and stops 210 px up.
         Thread.Sleep(1)
-        If toastForm.Location.Y <= sd.Bottom - toastForm.Height Then
+        If toastForm.Location.Y <= workingArea.Bottom - toastForm.Height Then
           completed = True
         End If
       End While
