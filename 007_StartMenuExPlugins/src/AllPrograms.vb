@@ -165,28 +165,28 @@ Public Class AllPrograms
         items.Sort(New AllProgramsItemSorter)
 
         'User Start Menu Programs
-        Dim items2 As New List(Of ToolStripItem)
-        Dim files2 As New List(Of FileInfo)
-        files2.AddRange(PathEnumerator.GetFiles(userProgramsPath))
-        files2.AddRange(PathEnumerator.GetFiles(programsDirectoryPath))
-        files2.Sort(New FileInfoNameSorter)
-        For Each file In files2
+        Dim userItems As New List(Of ToolStripItem)
+        Dim userFiles As New List(Of FileInfo)
+        userFiles.AddRange(PathEnumerator.GetFiles(userProgramsPath))
+        userFiles.AddRange(PathEnumerator.GetFiles(programsDirectoryPath))
+        userFiles.Sort(New FileInfoNameSorter)
+        For Each file In userFiles
             Dim name As String = file.Name
             If Shortcuts.IsShortcut(file.FullName) Then
                 name = name.Replace(file.Extension, Nothing)
             End If
             Dim item As New File(name, file.FullName, SubMenuIconSize, SubMenuIconSize)
-            items2.Add(item)
+            userItems.Add(item)
         Next
-        RemoveDuplicateItems(items2)
+        RemoveDuplicateItems(userItems)
         ' The user block is sorted before the separator is appended, so the separator stays as
         ' the last entry of that block.
-        items2.Sort(New AllProgramsItemSorter)
+        userItems.Sort(New AllProgramsItemSorter)
 
         'Add User Start Menu Programs on top, followed by a separator
-        If items2.Count > 0 Then
-            items2.Add(New ToolStripSeparator)
-            items.InsertRange(0, items2)
+        If userItems.Count > 0 Then
+            userItems.Add(New ToolStripSeparator)
+            items.InsertRange(0, userItems)
         End If
         Return items
     End Function

@@ -120,10 +120,10 @@ Public Class Folder
     Private Function GetFolderItems() As List(Of ToolStripItem)
         Dim dirs As List(Of DirectoryInfo) = PathEnumerator.GetDirectories(path)
         Dim files As List(Of FileInfo) = PathEnumerator.GetFiles(path)
-        Dim items As Integer = dirs.Count + files.Count
+        Dim itemCount As Integer = dirs.Count + files.Count
         Dim toolStripItems As New List(Of ToolStripItem)
 
-        If items <> 0 Then
+        If itemCount <> 0 Then
             ' Folders are added before files, so subfolders come first in the submenu.
             Dim dirEnum As List(Of DirectoryInfo).Enumerator = dirs.GetEnumerator
             Dim fileEnum As List(Of FileInfo).Enumerator = files.GetEnumerator

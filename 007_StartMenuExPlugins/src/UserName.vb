@@ -39,10 +39,10 @@ Public Class UserName
             Graphics.SmoothingMode = SmoothingMode.AntiAlias
             ' Width and height are reduced by 1 so the 1 px black outline stays inside the bitmap.
             ' For Large, the rectangle is (0, 0, 47, 47).
-            Dim Ret As GraphicsPath = RectangleToRoundedPath(New Rectangle(0, 0, Size.Width - 1, Size.Height - 1))
+            Dim outline As GraphicsPath = RectangleToRoundedPath(New Rectangle(0, 0, Size.Width - 1, Size.Height - 1))
 
-            Graphics.FillPath(Brushes.White, Ret)
-            Graphics.DrawPath(Pens.Black, Ret)
+            Graphics.FillPath(Brushes.White, outline)
+            Graphics.DrawPath(Pens.Black, outline)
 
             Graphics.DrawImage(Thumb, 2, 2, Size.Width - 4, Size.Height - 4)
             ' Only the bordered picture is kept; the file is let go.
