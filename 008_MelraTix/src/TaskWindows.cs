@@ -28,16 +28,14 @@ namespace smx.Shell
 			// Enumerate through all top level windows
 			public void Enumerate()
 			{
-				int res;
-
-				// Empty array
+				// No windows yet
 				Windows = null;
 				
 				// The delegate is held in a local so the GC.KeepAlive call below can keep it
 				// reachable. Native code calls back through it until EnumWindows returns.
 				EnumWindowsProc wp = WindowEnum;
 				
-				res = EnumWindows(wp, System.IntPtr.Zero);
+				EnumWindows(wp, System.IntPtr.Zero);
 				
 				// Without this, the delegate could be collected while EnumWindows is still calling
 				// it.
@@ -67,7 +65,7 @@ namespace smx.Shell
 						// The array grows by exactly one slot per match. With 3 handles already
 						// stored, a 4-element array is made, the 3 are copied in, and hWnd goes at
 						// index 3.
-						Windows = (IntPtr[]) Utils.CopyArray((Array)Windows, new IntPtr[uboundWindows + 1]);
+						Windows = (IntPtr[]) Utils.CopyArray(Windows, new IntPtr[uboundWindows + 1]);
 						Windows[uboundWindows] = hWnd; 
 					}
 		
@@ -713,24 +711,24 @@ namespace smx.Shell
 		
 		public class WindowStateWatcher : IDisposable
 		{
-			private WindowActivationWatcherForm _wawf;
-			private WindowActivationWatcherForm wawf
+			private WindowActivationWatcherForm _watcherForm;
+			private WindowActivationWatcherForm watcherForm
 			{
 				get
 				{
-					return _wawf;
+					return _watcherForm;
 				}
 				// Unhooks the old watcher before hooking the new one, so a replaced watcher never
 				// calls into this object.
 				set
 				{
-					if (_wawf != null)
-						_wawf.WindowEvent -= wawf_WindowEvent;
+					if (_watcherForm != null)
+						_watcherForm.WindowEvent -= watcherForm_WindowEvent;
 					
-					_wawf = value;
+					_watcherForm = value;
 					
-					if (_wawf != null)
-						_wawf.WindowEvent += wawf_WindowEvent;
+					if (_watcherForm != null)
+						_watcherForm.WindowEvent += watcherForm_WindowEvent;
 				}
 			}
 			
@@ -740,7 +738,7 @@ namespace smx.Shell
 			
 			public WindowStateWatcher()
 			{
-				wawf = new WindowActivationWatcherForm();
+				watcherForm = new WindowActivationWatcherForm();
 			}
 			
 			/// <summary>
@@ -749,10 +747,10 @@ namespace smx.Shell
 			/// </summary>
 			public void Dispose()
 			{
-				wawf.Dispose();
+				watcherForm.Dispose();
 			}
 			
-			private void wawf_WindowEvent(object sender, WindowEventInfo e)
+			private void watcherForm_WindowEvent(object sender, WindowEventInfo e)
 			{
 				if (WindowEvent != null)
 				{
@@ -762,22 +760,22 @@ namespace smx.Shell
 		}
 					
 				
-		private WindowStateWatcher _windowActivationWatcher;
-		private WindowStateWatcher windowActivationWatcher
+		private WindowStateWatcher _windowStateWatcher;
+		private WindowStateWatcher windowStateWatcher
 		{
 			get
 			{
-				return _windowActivationWatcher;
+				return _windowStateWatcher;
 			}
 			set
 			{
-				if (_windowActivationWatcher != null)
-					_windowActivationWatcher.WindowEvent -= windowStateWatcher_WindowEvent;
+				if (_windowStateWatcher != null)
+					_windowStateWatcher.WindowEvent -= windowStateWatcher_WindowEvent;
 					
-				_windowActivationWatcher = value;
+				_windowStateWatcher = value;
 				
-				if (_windowActivationWatcher != null)
-					_windowActivationWatcher.WindowEvent += windowStateWatcher_WindowEvent;
+				if (_windowStateWatcher != null)
+					_windowStateWatcher.WindowEvent += windowStateWatcher_WindowEvent;
 			}
 		}
 		
@@ -819,7 +817,7 @@ namespace smx.Shell
 		public TaskWindows()
 		{
 			windowEnum = new WindowEnumerator();
-			windowActivationWatcher = new WindowStateWatcher();
+			windowStateWatcher = new WindowStateWatcher();
 			
 			AddWindow();
 		}
@@ -832,14 +830,14 @@ namespace smx.Shell
 		
 		private bool ContainsWindow(IntPtr Window)
 		{
-			int e;
+			int i;
 			
 			if (Windows == null)
 				return false;
 				
-			for (e = 0; e <= Windows.Length - 1; e++)
+			for (i = 0; i <= Windows.Length - 1; i++)
 			{
-				if (Windows[e].Handle.Equals(Window))
+				if (Windows[i].Handle.Equals(Window))
 				{
 					return true;
 				}
@@ -861,11 +859,11 @@ namespace smx.Shell
 				return;
 			
 			
-			int e;
+			int i;
 			
-			for (e = 0; e <= windowEnum.Windows.Length - 1; e++)
+			for (i = 0; i <= windowEnum.Windows.Length - 1; i++)
 			{
-				if (!ContainsWindow(windowEnum.Windows[e]))
+				if (!ContainsWindow(windowEnum.Windows[i]))
 				{
 					int ubound;
 					
@@ -878,8 +876,8 @@ namespace smx.Shell
 						ubound = Windows.Length;
 					}
 
-					Windows = (Window[]) Utils.CopyArray((Array)Windows, new Window[ubound + 1]);
-					Windows[ubound] = new Window(windowEnum.Windows[e]);
+					Windows = (Window[]) Utils.CopyArray(Windows, new Window[ubound + 1]);
+					Windows[ubound] = new Window(windowEnum.Windows[i]);
 				}
 			}
 			
@@ -893,43 +891,43 @@ namespace smx.Shell
 		/// </summary>
 		private void RemoveWindow()
 		{		
-			int e;
+			int i;
 			
 			if (Windows == null)		
 				return;
 			
-			Window[] oldWindows = null;
+			Window[] openWindows = null;
 
-			for (e = 0; e <= Windows.Length - 1; e++)
+			for (i = 0; i <= Windows.Length - 1; i++)
 			{
-				if (Windows[e].Closed)
+				if (Windows[i].Closed)
 				{
-					Windows[e] = null;
+					Windows[i] = null;
 				}
 			}
 
-			for (e = 0; e <= Windows.Length - 1; e++)
+			for (i = 0; i <= Windows.Length - 1; i++)
 			{
-				if (Windows[e] != null)
+				if (Windows[i] != null)
 				{
 					int ubound;
 					
-					if (oldWindows == null)
+					if (openWindows == null)
 					{
 						ubound = 0;
 					}
 					else
 					{
-						ubound = oldWindows.Length;
+						ubound = openWindows.Length;
 					}
 					
-					oldWindows = (Window[]) Utils.CopyArray((Array)oldWindows,new Window[ubound + 1]);
-					oldWindows[ubound] = Windows[e];
+					openWindows = (Window[]) Utils.CopyArray(openWindows,new Window[ubound + 1]);
+					openWindows[ubound] = Windows[i];
 				}
 			}
 			
-			// If every entry was closed, oldWindows stays null, so Windows becomes null.
-			Windows = oldWindows;
+			// If every entry was closed, openWindows stays null, so Windows becomes null.
+			Windows = openWindows;
 		}
 		
 		private void windowStateWatcher_WindowEvent(object sender, WindowEventInfo e)
@@ -940,7 +938,7 @@ namespace smx.Shell
 				{					
 					if (FocusChangedEvent != null)
 					{
-						FocusChangedEvent(this, new EventArgs() {});
+						FocusChangedEvent(this, new EventArgs());
 					}
 										
 					break;
@@ -953,7 +951,7 @@ namespace smx.Shell
 									
 					if (WindowsChangedEvent != null)
 					{
-						WindowsChangedEvent(this, new EventArgs() { });
+						WindowsChangedEvent(this, new EventArgs());
 					}
 					
 					break;
@@ -966,7 +964,7 @@ namespace smx.Shell
 					
 					if (WindowsChangedEvent != null)
 					{
-						WindowsChangedEvent(this, new EventArgs() { });
+						WindowsChangedEvent(this, new EventArgs());
 					}
 					
 					break;
