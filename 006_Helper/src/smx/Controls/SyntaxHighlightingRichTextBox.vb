@@ -196,8 +196,7 @@ Namespace smx.Controls
                                 TypeList.Add(typ.Name)
                                 ' Needs a public parameterless constructor. The instance exists
                                 ' only so its Properties can be read.
-                                Dim instance As Object = typ.InvokeMember(Nothing, Reflection.BindingFlags.CreateInstance, Nothing, Nothing, Nothing, Nothing)
-                                Dim Item As MenuSystem.StartMenuExMenuItem = DirectCast(instance, MenuSystem.StartMenuExMenuItem)
+                                Dim Item As MenuSystem.StartMenuExMenuItem = DirectCast(typ.InvokeMember(Nothing, Reflection.BindingFlags.CreateInstance, Nothing, Nothing, Nothing, Nothing), MenuSystem.StartMenuExMenuItem)
                                 If Item.Properties IsNot Nothing Then PropertyList.AddRange(Item.Properties)
                             End If
                         Next

@@ -10,11 +10,8 @@ Public Class IPCClient
 
     Public Sub SendMessage()
 
-        Dim otherApp As Object
         ' The URL must match the channel name and service name that IPCServer registers.
-        otherApp = Activator.GetObject(GetType(IRemoteObject), "ipc://MelraTix/StartMenuEx")
-
-        CType(otherApp, IRemoteObject).ShowMenu()
+        CType(Activator.GetObject(GetType(IRemoteObject), "ipc://MelraTix/StartMenuEx"), IRemoteObject).ShowMenu()
     End Sub
 
 End Class

@@ -72,7 +72,7 @@ Namespace smx.MenuSystem
                 If NumberOfNotches = 1 Then
                     MouseScroll(Direction)
                 Else
-                    For tel As Integer = 1 To NumberOfNotches
+                    For notch As Integer = 1 To NumberOfNotches
                         MouseScroll(Direction)
                     Next
                 End If

@@ -19,12 +19,12 @@ Public MustInherit Class StartMenuExMenuItem
   ''' </summary>
   Public Overridable Property iconIndex() As Integer
     Get
-      ' Initialize it the first time, otherwise return us the already found treesize
+      ' Initialize it the first time, otherwise return us the already found index
       If Not initIconIndex Then
         ' Only the index is kept, so the Icons object can be disposed right away.
-        Dim TreeSize As New Shell.Icons(IconSize)
-        _iconIndex = GetIconIndex(TreeSize)
-        TreeSize.Dispose()
+        Dim icons As New Shell.Icons(IconSize)
+        _iconIndex = GetIconIndex(icons)
+        icons.Dispose()
         initIconIndex = True
       End If
       Return _iconIndex
@@ -282,9 +282,9 @@ Public MustInherit Class StartMenuExMenuItem
     Get
       ' Built once and cached until Dispose or a new value is assigned.
       If _image Is Nothing Then
-        Dim TreeSize As New Shell.Icons(IconSize)
-        _image = TreeSize.GetImage
-        TreeSize.Dispose()
+        Dim icons As New Shell.Icons(IconSize)
+        _image = icons.GetImage
+        icons.Dispose()
       End If
       Return _image
     End Get
@@ -327,8 +327,8 @@ Public MustInherit Class StartMenuExMenuItem
       Case Shell.ShellContextMenu.ContextMenuResult.Properties
         Call RePopulateMenu()
       Case Shell.ShellContextMenu.ContextMenuResult.Rename
-        Using l As New Shell.frmRenameDialog(Path)
-        l.ShowDialog()
+        Using renameDialog As New Shell.frmRenameDialog(Path)
+        renameDialog.ShowDialog()
         End Using
         Call RePopulateMenu()
     End Select

@@ -3,7 +3,7 @@ Partial Friend Class TearOffForm
 
   Inherits System.Windows.Forms.Form
 
-  Private WithEvents dd As New ScrollableToolStripDropDownMenu
+  Private WithEvents tornOffMenu As New ScrollableToolStripDropDownMenu
 
   End Class
 End Namespace

@@ -21,27 +21,27 @@ Public Class Connections
     If IO.File.Exists(Filename) Then
       Dim sr As New IO.StreamReader(Filename)
       Dim Line As String
-      Dim str As String
-      Dim res() As String = Nothing
+      Dim name As String
+      Dim names() As String = Nothing
       Dim i As Integer
       While sr.Peek <> -1
         Line = sr.ReadLine()
         ' Each section header names one entry, so "[Office VPN]" yields "Office VPN".
         If Line.IndexOf("[") <> -1 AndAlso Line.IndexOf("]") <> -1 Then
-          str = Line.Substring(Line.IndexOf("[") + 1)
-          str = str.Substring(0, str.IndexOf("]"))
-          ' While res is Nothing, i stays 0, so the first name lands at index 0 and each later one
+          name = Line.Substring(Line.IndexOf("[") + 1)
+          name = name.Substring(0, name.IndexOf("]"))
+          ' While names is Nothing, i stays 0, so the first name lands at index 0 and each later one
           ' grows the array by one.
-          If res IsNot Nothing Then
-            i = res.Length
+          If names IsNot Nothing Then
+            i = names.Length
           End If
-          ReDim Preserve res(i)
-          res(i) = str
+          ReDim Preserve names(i)
+          names(i) = name
         End If
       End While
       sr.Close()
       ' Still Nothing when the file has no bracketed lines.
-      Return res
+      Return names
     Else
       Return Nothing
     End If

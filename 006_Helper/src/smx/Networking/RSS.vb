@@ -77,8 +77,7 @@ Namespace smx.Networking
             ''' <remarks></remarks>
             Private ReadOnly Property CacheFile() As String
                 Get
-                    Dim Path As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\" & FixFileName(URL) & ".tmp"
-                    Return Path
+                    Return My.Computer.FileSystem.SpecialDirectories.Temp & "\" & FixFileName(URL) & ".tmp"
                 End Get
             End Property
 
@@ -131,11 +130,11 @@ Namespace smx.Networking
                 blnReloadingFeed = True
 
                 Try
-                    ' This local shadows the field. The field is only assigned in
-                    ' RunWorkerCompleted, on the thread that started the worker.
-                    Dim objFeed As RssFeed = RssFeed.FromUri(URL)
-                    If Not objFeed Is Nothing Then
-                        e.Result = objFeed
+                    ' The field is only assigned in RunWorkerCompleted, on the thread that
+                    ' started the worker.
+                    Dim downloaded As RssFeed = RssFeed.FromUri(URL)
+                    If Not downloaded Is Nothing Then
+                        e.Result = downloaded
                     End If
                 Catch ex As Exception
                     ' Any download or parse failure leaves the result Nothing. The previous feed
@@ -314,12 +313,12 @@ Namespace smx.Networking
                     m_link = node.InnerText
                 End If
 
-                For Each last As XmlNode In itemNode.ChildNodes
+                For Each child As XmlNode In itemNode.ChildNodes
                     ' Matches the qualified name, so the prefix must be exactly "content". Only
                     ' the first match is used, and its first child (text or CDATA) supplies the
                     ' value. An empty element throws.
-                    If last.Name = "content:encoded" Then
-                        m_contentEncoded = last.FirstChild.Value
+                    If child.Name = "content:encoded" Then
+                        m_contentEncoded = child.FirstChild.Value
                         Exit For
                     End If
                 Next

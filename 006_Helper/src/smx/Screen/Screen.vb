@@ -44,13 +44,13 @@ Namespace smx.Screen
             windowRect = New RECT
             GetWindowRect(hWnd, windowRect)
             windowPosition = windowRect.ToRectangle
-            Dim applicationWindowBorder As Rectangle
+            Dim screenBounds As Rectangle
             ' Bounds of the screen containing point (0, 0). A window filling any other monitor
             ' does not match.
-            applicationWindowBorder = System.Windows.Forms.Screen.GetBounds(New Point(0, 0))
+            screenBounds = System.Windows.Forms.Screen.GetBounds(New Point(0, 0))
             ' The window rectangle must equal the screen bounds exactly; one pixel of difference
             ' makes this return False.
-            If windowPosition.Equals(applicationWindowBorder) = True Then
+            If windowPosition.Equals(screenBounds) = True Then
                 ' se pare ca un program utilizeaza tot ecranul...
                 Dim style As Integer
                 style = Screen.GetWindowLong(hWnd, GWL_STYLE)

@@ -70,8 +70,7 @@ Public Class RecycleBin
             Items += shqrbInfo.i64NumItems
             Bytes += shqrbInfo.i64Size
         Next
-        Dim rbInfo As New RecycleBinInfo(Items, Bytes)
-        Return rbInfo
+        Return New RecycleBinInfo(Items, Bytes)
     End Function
     Public Shared Sub OpenRecycleBin()
         ' Any failure to start Explorer is swallowed, so a failed open does nothing.

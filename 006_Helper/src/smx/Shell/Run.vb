@@ -17,17 +17,8 @@ Namespace smx.Shell
 
         Public Shared Sub ShowRunDialog(ByVal handle As IntPtr)
 
-            Dim hOwner As Integer = handle.ToInt32
-            Dim Unknown1, Unknown2 As Integer
-            Dim szTitle, szPrompt As String
-
-            Unknown1 = 0
-            Unknown2 = 0
-            szTitle = Nothing
-            szPrompt = Nothing
-
             ' Null title and prompt leave the dialog's own text; the result is not used.
-            SHRunDialog(hOwner, Unknown1, Unknown2, szTitle, szPrompt, 0)
+            SHRunDialog(handle.ToInt32, 0, 0, Nothing, Nothing, 0)
 
 
         End Sub

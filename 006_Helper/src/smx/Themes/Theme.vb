@@ -198,8 +198,8 @@ Namespace smx.Themes
             ' returns Nothing.
             Try
                 Dim ini As New INI(FileName)
-                Dim t As New Theme
-                With t
+                Dim iniTheme As New Theme
+                With iniTheme
                     ' Section and key names must match those written by Save, including the
                     ' spelling "Seperator".
                     .Text = ini.Read("Theme", "Text")
@@ -216,7 +216,7 @@ Namespace smx.Themes
                     .MenuBackground = ini.Read("Theme", "MenuBackground")
                 End With
 
-                Return t
+                Return iniTheme
             Catch ex As Exception
             End Try
         End Function
@@ -391,15 +391,14 @@ Namespace smx.Themes
 
             Public Function Read(ByVal section As String, ByVal key As String) As Color
                 Dim ret As String = Nothing
-                Dim sb As String = ""
                 ' 255-character buffer. An Int32 in decimal needs at most 11 characters; longer
                 ' values are cut.
-                sb = sb.PadLeft(255, vbNullChar)
+                Dim buffer As New String(vbNullChar, 255)
 
                 ' The return value is the number of characters copied, not counting the
                 ' terminating null.
-                Dim count As Integer = GetPrivateProfileString(section, key, Nothing, sb, 255, iniPath)
-                If count > 0 Then : ret = sb.Substring(0, count) : End If
+                Dim count As Integer = GetPrivateProfileString(section, key, Nothing, buffer, 255, iniPath)
+                If count > 0 Then : ret = buffer.Substring(0, count) : End If
 
                 ' ret stays Nothing when nothing was read, and CInt turns that into 0.
                 Return Color.FromArgb(CInt(ret))
