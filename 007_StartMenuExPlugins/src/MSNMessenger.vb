@@ -198,30 +198,30 @@ Public Class MSNMessenger
                 ' Groups is tested before OnlineOffline, so when both are set to True the
                 ' messenger's own groups win and the online/offline split is ignored.
                 If groups = True Then
-                    Dim _IMessengerGroups As IMessengerGroups = DirectCast(msnMsgr.MyGroups, IMessengerGroups)
+                    Dim messengerGroups As IMessengerGroups = DirectCast(msnMsgr.MyGroups, IMessengerGroups)
 
-                    Dim _IMessengerGroup As IMessengerGroup
-                    Dim _contacts As List(Of IMessengerContact)
-                    Dim _mnuGroupItem As MessengerGroup
+                    Dim messengerGroup As IMessengerGroup
+                    Dim groupContacts As List(Of IMessengerContact)
+                    Dim mnuGroup As MessengerGroup
 
                     ' Every messenger group becomes a submenu even when it has no contacts left
                     ' after filtering; an account with no groups gives an empty list, and
                     ' MenuOpening then adds no header.
-                    For i As Integer = 0 To _IMessengerGroups.Count - 1
-                        _IMessengerGroup = DirectCast(_IMessengerGroups.Item(i), IMessengerGroup)
+                    For i As Integer = 0 To messengerGroups.Count - 1
+                        messengerGroup = DirectCast(messengerGroups.Item(i), IMessengerGroup)
                         ' The flag passed is Not showOffline, the same as in flat mode, so
                         ' ShowOffline filters within each group.
-                        _contacts = MSN.GetContacts(_IMessengerGroup, Not showOffline)
+                        groupContacts = MSN.GetContacts(messengerGroup, Not showOffline)
 
-                        _mnuGroupItem = New MessengerGroup(_IMessengerGroup.Name, onlineIcon, SubMenuIconSize, SubMenuIconSize)
+                        mnuGroup = New MessengerGroup(messengerGroup.Name, onlineIcon, SubMenuIconSize, SubMenuIconSize)
 
-                        For Each contact As MessengerAPI.IMessengerContact In _contacts
-                            Dim _mnuContactItem As New MessengerContact(contact.FriendlyName, GetContactIcon(contact), contact, SubMenuIconSize)
+                        For Each contact As MessengerAPI.IMessengerContact In groupContacts
+                            Dim mnuContact As New MessengerContact(contact.FriendlyName, GetContactIcon(contact), contact, SubMenuIconSize)
 
-                            _mnuGroupItem.DropDownItems.Add(_mnuContactItem)
+                            mnuGroup.DropDownItems.Add(mnuContact)
                         Next
 
-                        items.Add(_mnuGroupItem)
+                        items.Add(mnuGroup)
 
                     Next
                 ElseIf onlineOfflineGroups Then

@@ -15,7 +15,7 @@ Public Class Power
     Private logOffIcon As String
     Private turnOffIcon As String
     Private restartIcon As String
-    Private standybyIcon As String
+    Private standbyIcon As String
     Private hibernateIcon As String
 
     Public Sub New()
@@ -84,7 +84,7 @@ Public Class Power
         items.Add(New PowerTurnOff(Language.GetString("POWER", "TurnOff"), turnOffIcon, SubMenuIconSize))
         items.Add(New PowerRestart(Language.GetString("POWER", "Restart"), restartIcon, SubMenuIconSize))
         items.Add(New System.Windows.Forms.ToolStripSeparator())
-        items.Add(New PowerStandby(Language.GetString("POWER", "Standby"), standybyIcon, SubMenuIconSize))
+        items.Add(New PowerStandby(Language.GetString("POWER", "Standby"), standbyIcon, SubMenuIconSize))
         items.Add(New PowerHibernate(Language.GetString("POWER", "Hibernate"), hibernateIcon, SubMenuIconSize))
         Return items
     End Function
@@ -586,7 +586,7 @@ Public Class Power
                 Case Language.GetString("POWER", "RestartIcon").ToLower
                     Me.restartIcon = p.Value
                 Case Language.GetString("POWER", "StandbyIcon").ToLower
-                    Me.standybyIcon = p.Value
+                    Me.standbyIcon = p.Value
                 Case Language.GetString("POWER", "HibernateIcon").ToLower
                     Me.hibernateIcon = p.Value
             End Select
